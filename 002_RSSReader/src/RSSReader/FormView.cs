@@ -1,0 +1,233 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using System.Collections;
+using System.Threading;
+
+namespace RSSReader
+{
+	public partial class FormView : Form, IView
+    {
+        #region Properties
+
+        public List<RSSObject> RSSFeed { get; set; }
+
+        #endregion
+        #region Private Constructor
+
+        private FormView()
+        {
+            RSSFeed = new List<RSSObject>();
+            RSSReader.NewItem += RSSReader_NewItem;
+            InitializeComponent();
+        }
+
+        #endregion
+        #region Non-Public Methods
+
+        /// <summary>
+        /// show a notification about new items in a feed
+        /// </summary>
+        public void RSSReader_NewItem(string feedname, int newquanity)
+        {
+            Logger.Instance.Log("FormView", "new items!");
+            NotificationIcon.BalloonTipText = string.Format("You have got {0} new items in {1}.",newquanity,feedname);
+            NotificationIcon.ShowBalloonTip(500);
+        }
+
+        private delegate void RefreshTree(bool fromFile);
+        private void RefreshTreeView(bool fromFile)
+        {
+            // bold font for every unread child node
+            System.Drawing.Font okfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Bold);
+            Logger.Instance.Log("FormView", "clearing the list.");
+            Items.Nodes.Clear();
+            Logger.Instance.Log("FormView", "cleared");
+            // if we need to refresh the data, we need to read it from the xml files again...
+            if (fromFile)
+            {
+                foreach (RSSObject o in RSSFeed)
+                {
+                    o.items = null;
+                    o.items = RSSReader.ToRssItemList(RSSReader.ReadFromFile(o.filename));
+                }
+            }
+            if (RSSFeed.Count > 0)
+            {
+                Logger.Instance.Log("FormView", "creating new treenode for each rss feed...");
+                // for all feeds do the code!
+                foreach (RSSObject tempRSSObject in RSSFeed)
+                {
+                    System.Windows.Forms.TreeNode[] tempTreenodeArray = new System.Windows.Forms.TreeNode[tempRSSObject.items.Count];
+                    // for all items in the feed..
+                    for (int tc = 0; tc < tempRSSObject.items.Count; tc++)
+                    {
+                        // make new treenode, and set the Text to be the title and the publication date
+                        tempTreenodeArray[tc] = new System.Windows.Forms.TreeNode(tempRSSObject.items[tc].title+string.Format(" [{0}]",RSSReader.getDateTime(tempRSSObject.items[tc].pubDate)));
+
+                        // if the item is not read, bolden the font
+                        if (!tempRSSObject.items[tc].isRead)
+                        {
+                            tempTreenodeArray[tc].NodeFont = okfont;
+                        }
+                        else
+                        {
+                            tempTreenodeArray[tc].NodeFont = new System.Drawing.Font(this.Items.Font, System.Drawing.FontStyle.Regular);
+                        }
+                    }
+                    System.Windows.Forms.TreeNode tempParentNode = new System.Windows.Forms.TreeNode("", tempTreenodeArray);
+                    
+                    if (tempRSSObject.unreadItems > 0)
+                    {
+                        // if item contains unread children, make it bold!
+                        tempParentNode.NodeFont = new System.Drawing.Font(this.Items.Font, System.Drawing.FontStyle.Bold);
+                        Logger.Instance.Log("FormView", string.Format("{0} unread items: {1}",tempRSSObject.title, tempRSSObject.unreadItems));
+                        tempParentNode.Text = string.Format("{0} ({1})", tempRSSObject.title, tempRSSObject.unreadItems);
+                    }
+                    else
+                    {
+                        tempParentNode.NodeFont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Regular);
+                        tempParentNode.Text = tempRSSObject.title;
+                    }
+
+                    // add the node to the treeview
+                    Items.Nodes.Add(tempParentNode);
+                }
+                Logger.Instance.Log("FormView", "created.");
+                Logger.Instance.Log("FormView", "setting right side content to first feeds first item.");
+                if (RSSFeed[0].items.Count > 0)
+                {
+                    Message.DocumentText = RSSFeed[0].items[0].description;
+                }
+                Logger.Instance.Log("FormView", "set.");
+            }
+        }
+
+        private void GetFeeds(bool firsttime)
+        {
+            // create urllist variable
+            List<string> urllist = new List<string>();
+
+            // get Feed URLs from config file!
+            try
+            {
+                RSSReaderApplication.GetFeedURLs(ref urllist);
+            }
+            catch (Exception e)
+            {
+                System.Windows.Forms.MessageBox.Show(e.Message);
+                System.Windows.Forms.Application.Exit();
+            }
+
+            var pb = ProgressBarSplash.GetInstance();
+            // if url array is not empty
+            if (urllist.Count > 0)
+            {
+                if (firsttime)
+                {
+                    pb.Invoke(new ProgressBarSplash.pbssetmax(pb.SetProgressBarMax), urllist.Count);
+                }
+                // for each url, add it to the feeds
+                try
+                {
+                    foreach (string url in urllist)
+                    {
+                        if (url.Length > 0)
+                        {
+                            RSSFeed.Add(RSSReader.getFeed(new Uri(url)));
+                            // message
+                            Logger.Instance.Log("FormView", string.Format("{0} added from configuration file.", url));
+                            if (firsttime)
+                            {
+                                pb.Invoke(new ProgressBarSplash.pbsincrease(pb.IncreaseProgressBar));
+                                pb.Invoke(new ProgressBarSplash.pbssettext(pb.SetLoadingText), "Loading " + RSSFeed[RSSFeed.Count-1].title);
+                            }
+                        }
+                    }
+                    
+                }
+                catch (Exception e)
+                {
+                    Logger.Instance.Log("FormView", string.Format("error while adding feeds."));
+                    Logger.Instance.Log("FormView", string.Format("exception message was: {0}. \n Stack trace: {1}\n", e.Message, e.StackTrace));
+                }
+            }
+            else
+            {
+                if(firsttime)
+                {
+                    pb.Invoke(new ProgressBarSplash.pbssetmax(pb.SetProgressBarMax), 1);
+                    pb.Invoke(new ProgressBarSplash.pbsincrease(pb.IncreaseProgressBar));
+                }
+            }
+
+        }
+        #endregion
+        #region Public Methods
+        static FormView instance;
+        public static FormView GetInstance()
+        {
+            if (instance == null)
+            {
+                instance = new FormView();
+            }
+            return instance;
+        }
+        /// <summary>
+        /// This is part of IView, this will actually launch the Reader GUI
+        /// </summary>
+        public void ShowView()
+        {
+            // create splash screen instance
+            var splash = ProgressBarSplash.GetInstance();
+            // start new thread for background job
+            Thread t = new Thread(UpdateFeedsBackgroundWorker);
+            Logger.Instance.Log("FormView", "started thread to update tree");
+            t.Start();
+
+            // set visual styles!
+            System.Windows.Forms.Application.EnableVisualStyles();
+            System.Windows.Forms.Application.Run(splash);
+        }
+
+        private void UpdateFeedsBackgroundWorker()
+        {
+            Logger.Instance.Log("FormView", "trying to update feeds");
+            bool firsttime = true;
+            if (RSSFeed.Count > 0)
+            {
+                for (int i = 0; i < RSSFeed.Count; i++)
+                {
+                    for (int j = 0; j < RSSFeed[i].items.Count; j++)
+                    {
+                        RSSFeed[i].items[j] = null;
+                    }
+                    RSSFeed[i] = null;
+                }
+                firsttime = false;
+            }
+
+            RSSFeed = new List<RSSObject>();
+            // get feeds
+            GetFeeds(firsttime);
+
+
+            if (Items.InvokeRequired)
+            {
+                Items.Invoke(new RefreshTree(RefreshTreeView), false);
+            }
+
+            // wait 2 minute, for next to happend!
+            Thread.Sleep(1000 * 60 * 2);
+
+            // wait and run again!
+            Logger.Instance.Log("FormView", "started thread to update tree");
+            Thread t = new Thread(UpdateFeedsBackgroundWorker);
+            t.Start();
+        }
+
+
+        #endregion
+    }
+}

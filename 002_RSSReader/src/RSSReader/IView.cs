@@ -1,0 +1,7 @@
+namespace RSSReader
+{
+    interface IView
+    {
+        void ShowView();
+    }
+}

@@ -1,0 +1,81 @@
+Imports System.Data.OleDb
+Namespace rssReader
+Public Class addRss
+    Sub ShowList()
+        Dim myConnectFavorite As OleDb.OleDbConnection = New OleDb.OleDbConnection _
+       ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=rssData.mdb")
+        myConnectFavorite.Open()
+        Dim myDataAdapterRssName As OleDb.OleDbDataAdapter
+        Dim myDataSetRssName As New DataSet
+        myDataAdapterRssName = New OleDb.OleDbDataAdapter _
+            ("SELECT * FROM rssData", myConnectFavorite)
+        myDataAdapterRssName.Fill(myDataSetRssName, "rssData")
+        Me.DataGridView1.DataSource = myDataSetRssName
+        Me.DataGridView1.DataMember = "rssData"
+    End Sub
+    Private Sub addRss_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.RssDataTableAdapter.Fill(Me.RssDataDataSet.rssData)
+        Dim myConnectFavorite As OleDb.OleDbConnection = New OleDb.OleDbConnection _
+       ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=rssData.mdb")
+        myConnectFavorite.Open()
+        Dim myDataAdapterTypeName, myDataAdapterNextType As OleDb.OleDbDataAdapter
+        Dim myDataSetType As New DataSet
+        myDataAdapterTypeName = New OleDb.OleDbDataAdapter _
+           ("SELECT * FROM TypeName", myConnectFavorite)
+        myDataAdapterTypeName.Fill(myDataSetType, "TypeName")
+        myDataAdapterNextType = New OleDb.OleDbDataAdapter _
+           ("SELECT * FROM NextType", myConnectFavorite)
+        myDataAdapterNextType.Fill(myDataSetType, "NextType")
+        Dim Relationcolumn As System.Data.DataColumn = myDataSetType.Tables("TypeName").Columns("ID")
+        Dim Relationcolumn2 As System.Data.DataColumn = myDataSetType.Tables("NextType").Columns("TypeId")
+        ' The name relation_id must match the display path set on typeId2.
+        myDataSetType.Relations.Add("relation_id", Relationcolumn, Relationcolumn2)
+        typeId1.DataSource = myDataSetType
+        typeId1.DisplayMember = "TypeName.CategoryName"
+        typeId2.DataSource = myDataSetType
+        ' This shares typeId1's data source, so the relation_id path lists only NextType rows
+        ' whose TypeId matches the selected TypeName ID.
+        typeId2.DisplayMember = "TypeName.relation_id.NextName"
+    End Sub
+
+    Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
+        Dim myConnectWriteToAccess As OleDb.OleDbConnection = New OleDb.OleDbConnection _
+       ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=rssData.mdb")
+        myConnectWriteToAccess.Open()
+        Dim myCommandFavorite As OleDbCommand
+        Dim strSQLInsertToFavoriteTitle As String
+        Dim WebUrl As String = txtUrl.Text.ToString()
+        Dim WebName As String = txtWn.Text.ToString()
+        ' Stores the displayed text of both combo boxes joined by a hyphen, not their IDs, so
+        ' categories "A" and "B" are saved as "A-B".
+        Dim WebTypeId As String = typeId1.Text.ToString() + "-" + typeId2.Text.ToString()
+        ' The round trip through a string drops fractional seconds.
+        Dim AddDate As Date = CDate(DateTime.Now.ToString())
+        strSQLInsertToFavoriteTitle = "INSERT INTO rssData(URL,WebName,AddDate,TypeId) " & _
+        "VALUES(?,?,?,?)"
+        myCommandFavorite = New OleDb.OleDbCommand _
+            (strSQLInsertToFavoriteTitle, myConnectWriteToAccess)
+        ' OLE DB parameters bind by position and the "@" names are ignored, so this order must
+        ' follow the column list.
+        myCommandFavorite.Parameters.AddWithValue("@URL", WebUrl)
+        myCommandFavorite.Parameters.AddWithValue("@WebName", WebName)
+        ' The type is set explicitly because AddWithValue would infer DBTimeStamp for a Date.
+        myCommandFavorite.Parameters.Add("@AddDate", OleDbType.Date).Value = AddDate
+        myCommandFavorite.Parameters.AddWithValue("@TypeId", WebTypeId)
+        myCommandFavorite.ExecuteNonQuery()
+        txtUrl.Text = ""
+        txtWn.Text = ""
+        ' Refills the grid data and rebuilds both combo lists, and ClearBeforeFill keeps rows from
+        ' doubling.
+        addRss_Load(sender, e)
+    End Sub
+
+    Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click
+        Me.Close()
+    End Sub
+
+    Private Sub txtWn_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtWn.SelectedIndexChanged
+
+    End Sub
+End Class
+End Namespace
