@@ -1,0 +1,13 @@
+#!/bin/bash
+# Builds every project of the repository, then runs every test project under tests/.
+# Run it from the repository's root under a display: xvfb-run -a bash tests/run.sh
+set -u
+export MONO_IOMAP=all MONO_BROWSER_ENGINE=webkit
+status=0
+for project in $(find . -path ./tests -prune -o \( -name '*.csproj' -o -name '*.vbproj' \) -print | sort); do
+  dotnet build "$project" -nologo -v q || status=1
+done
+for project in $(find tests \( -name '*.csproj' -o -name '*.vbproj' \) | sort); do
+  dotnet test "$project" -nologo || status=1
+done
+exit $status
