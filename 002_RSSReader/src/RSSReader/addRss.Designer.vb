@@ -98,7 +98,7 @@ Partial Class addRss
         'RssDataBindingSource
         '
         Me.RssDataBindingSource.DataMember = "rssData"
-        Me.RssDataBindingSource.DataSource = Me.BindingSource1
+        Me.RssDataBindingSource.DataSource = Me.RssDataDataSet
         '
         'BindingSource1
         '
@@ -200,7 +200,7 @@ Partial Class addRss
         'RssDataBindingSource1
         '
         Me.RssDataBindingSource1.DataMember = "rssData"
-        Me.RssDataBindingSource1.DataSource = Me.BindingSource1
+        Me.RssDataBindingSource1.DataSource = Me.RssDataDataSet
         '
         'addRss
         '

@@ -15,6 +15,11 @@ Public Class addRss
     End Sub
     Private Sub addRss_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.RssDataTableAdapter.Fill(Me.RssDataDataSet.rssData)
+        ' Mono's DataGridView misses rows that reach its list after it is bound, so it is bound again
+        ' to the filled list, without the blank row that it had begun.
+        Me.DataGridView1.DataSource = Nothing
+        Me.RssDataBindingSource.CancelEdit()
+        Me.DataGridView1.DataSource = Me.RssDataBindingSource
         Dim myConnectFavorite As OleDb.OleDbConnection = New OleDb.OleDbConnection _
        ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=rssData.mdb")
         myConnectFavorite.Open()
@@ -28,14 +33,14 @@ Public Class addRss
         myDataAdapterNextType.Fill(myDataSetType, "NextType")
         Dim Relationcolumn As System.Data.DataColumn = myDataSetType.Tables("TypeName").Columns("ID")
         Dim Relationcolumn2 As System.Data.DataColumn = myDataSetType.Tables("NextType").Columns("TypeId")
-        ' The name relation_id must match the display path set on typeId2.
+        ' The name relation_id must match the data member of typeId2's list.
         myDataSetType.Relations.Add("relation_id", Relationcolumn, Relationcolumn2)
-        typeId1.DataSource = myDataSetType
-        typeId1.DisplayMember = "TypeName.CategoryName"
-        typeId2.DataSource = myDataSetType
-        ' This shares typeId1's data source, so the relation_id path lists only NextType rows
+        typeId1.DataSource = New BindingSource(myDataSetType, "TypeName")
+        typeId1.DisplayMember = "CategoryName"
+        typeId2.DataSource = New BindingSource(typeId1.DataSource, "relation_id")
+        ' This follows typeId1's list through relation_id, so it lists only NextType rows
         ' whose TypeId matches the selected TypeName ID.
-        typeId2.DisplayMember = "TypeName.relation_id.NextName"
+        typeId2.DisplayMember = "NextName"
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
@@ -68,6 +73,14 @@ Public Class addRss
         ' Refills the grid data and rebuilds both combo lists, and ClearBeforeFill keeps rows from
         ' doubling.
         addRss_Load(sender, e)
+    End Sub
+
+    ' Mono's chained BindingSource does not follow its parent's position, so typeId2's list is
+    ' taken again through relation_id whenever the category changes.
+    Private Sub typeId1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles typeId1.SelectedIndexChanged
+        If typeId1.DataSource IsNot Nothing Then
+            typeId2.DataSource = New BindingSource(typeId1.DataSource, "relation_id")
+        End If
     End Sub
 
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click

@@ -3,6 +3,11 @@ Public Class editRss
 
     Private Sub editRss_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.RssDataTableAdapter.Fill(Me.RssDataDataSet.rssData)
+        ' Mono's DataGridView misses rows that reach its list after it is bound, so it is bound again
+        ' to the filled list, without the blank row that it had begun.
+        Me.DataGridView1.DataSource = Nothing
+        Me.RssDataBindingSource.CancelEdit()
+        Me.DataGridView1.DataSource = Me.RssDataBindingSource
 
     End Sub
 
