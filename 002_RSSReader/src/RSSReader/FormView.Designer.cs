@@ -1,5 +1,7 @@
 using System;
 using System.Linq;
+using RSSReader.GUI;
+using RSSReader.Misc;
 
 namespace RSSReader
 {
@@ -185,18 +187,14 @@ namespace RSSReader
 
         void AddFeed_Click(object sender, EventArgs e)
         {
-            InputMessageBox newfeed = new InputMessageBox();
+            AddFeedDialog newfeed = new AddFeedDialog();
             var result = newfeed.ShowDialog(this);
             if (result == System.Windows.Forms.DialogResult.OK)
             {
                 try
                 {
-                    using (System.IO.StreamWriter writer = System.IO.File.AppendText(RSSReaderApplication.AppDataPath+"rssreader.conf"))
-                    {
-                        writer.WriteLine(newfeed.url);
-                    }
                     Logger.Instance.Log("FormView", "adding new item to feeds.");
-                    RSSFeed.Add(RSSReader.getFeed(new Uri(newfeed.url)));
+                    RSSFeed.Add(Reader.getFeed(App.Config[App.Config.Count - 1]));
                     Logger.Instance.Log("FormView", string.Format("currently there are {0} feeds in library.",RSSFeed.Count));
                     Logger.Instance.Log("FormView", "refreshing list...");
                     RefreshTreeView(false);

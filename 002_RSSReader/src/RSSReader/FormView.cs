@@ -4,6 +4,8 @@ using System.Linq;
 using System.Windows.Forms;
 using System.Collections;
 using System.Threading;
+using RSSReader.GUI;
+using RSSReader.Misc;
 
 namespace RSSReader
 {
@@ -19,7 +21,7 @@ namespace RSSReader
         private FormView()
         {
             RSSFeed = new List<RSSObject>();
-            RSSReader.NewItem += RSSReader_NewItem;
+            Reader.NewItem += RSSReader_NewItem;
             InitializeComponent();
         }
 
@@ -50,7 +52,7 @@ namespace RSSReader
                 foreach (RSSObject o in RSSFeed)
                 {
                     o.items = null;
-                    o.items = RSSReader.ToRssItemList(RSSReader.ReadFromFile(o.filename));
+                    o.items = Reader.ToRssItemList(Reader.ReadFromFile(o.filename));
                 }
             }
             if (RSSFeed.Count > 0)
@@ -64,7 +66,7 @@ namespace RSSReader
                     for (int tc = 0; tc < tempRSSObject.items.Count; tc++)
                     {
                         // make new treenode, and set the Text to be the title and the publication date
-                        tempTreenodeArray[tc] = new System.Windows.Forms.TreeNode(tempRSSObject.items[tc].title+string.Format(" [{0}]",RSSReader.getDateTime(tempRSSObject.items[tc].pubDate)));
+                        tempTreenodeArray[tc] = new System.Windows.Forms.TreeNode(tempRSSObject.items[tc].title+string.Format(" [{0}]",Reader.getDateTime(tempRSSObject.items[tc].pubDate)));
 
                         // if the item is not read, bolden the font
                         if (!tempRSSObject.items[tc].isRead)
@@ -112,7 +114,7 @@ namespace RSSReader
             // get Feed URLs from config file!
             try
             {
-                RSSReaderApplication.GetFeedURLs(ref urllist);
+                urllist = App.Config.ConvertAll(c => c.URL);
             }
             catch (Exception e)
             {
@@ -135,7 +137,7 @@ namespace RSSReader
                     {
                         if (url.Length > 0)
                         {
-                            RSSFeed.Add(RSSReader.getFeed(new Uri(url)));
+                            RSSFeed.Add(Reader.getFeed(App.Config.Find(c => c.URL == url)));
                             // message
                             Logger.Instance.Log("FormView", string.Format("{0} added from configuration file.", url));
                             if (firsttime)

@@ -47,6 +47,11 @@ namespace RSSReader.GUI
 
         public void RSSReader_NewItem(string feedname, int newquanity)
         {
+            if (this.InvokeRequired)
+            {
+                this.BeginInvoke(new Reader.NewItemHandler(RSSReader_NewItem), feedname, newquanity);
+                return;
+            }
             Logger.Instance.Log("FormView", "new items!");
             this.NotificationIcon.BalloonTipText = String.Format("You have got {0} new items in {1}.", newquanity, feedname);
             this.NotificationIcon.ShowBalloonTip(500);
@@ -115,24 +120,23 @@ namespace RSSReader.GUI
                 if (splash != null)
                     splash.Invoke(new ProgressBarSplash.pbssetmax(splash.SetProgressBarMax), App.Config.Count);
                 
-                try
-                {   
-                    foreach (Config config in App.Config)
+                foreach (Config config in App.Config)
+                {
+                    try
                     {
                         RSSFeed.Add(Reader.getFeed(config));
                         Logger.Instance.Log("FormView", string.Format("{0} added from configuration file.", config.URL));
-                        if (splash != null)
-                        {
-                            splash.Invoke(new ProgressBarSplash.pbsincrease(splash.IncreaseProgressBar));
-                            splash.Invoke(new ProgressBarSplash.pbssettext(splash.SetLoadingText), "Loading " + config.Title);
-                        }
                     }
-                }
-
-                catch (Exception e)
-                {
-                    Logger.Instance.Log("FormView", string.Format("error while adding feeds."));
-                    Logger.Instance.Log("FormView", string.Format("exception message was: {0}. \n Stack trace: {1}\n", e.Message, e.StackTrace));
+                    catch (Exception e)
+                    {
+                        Logger.Instance.Log("FormView", string.Format("error while adding feeds."));
+                        Logger.Instance.Log("FormView", string.Format("exception message was: {0}. \n Stack trace: {1}\n", e.Message, e.StackTrace));
+                    }
+                    if (splash != null)
+                    {
+                        splash.Invoke(new ProgressBarSplash.pbsincrease(splash.IncreaseProgressBar));
+                        splash.Invoke(new ProgressBarSplash.pbssettext(splash.SetLoadingText), "Loading " + config.Title);
+                    }
                 }
             }
 

@@ -1,0 +1,23 @@
+using System;
+using System.Windows.Forms;
+
+namespace RSSReader.GUI
+{
+    static class Program
+    {
+        /// <summary>
+        /// The window that the program shows once the splash is done.
+        /// </summary>
+        public static IView View;
+
+        [STAThread]
+        static void Main()
+        {
+            View = FormView.GetInstance();
+            View.ShowView();
+            // the tray icon goes with its window; the feed updater is a foreground thread that never ends: leave with the window
+            ((Form)View).Dispose();
+            Environment.Exit(0);
+        }
+    }
+}

@@ -1,0 +1,134 @@
+// Stand-in for the browser engine (mono-webkit) that Mono's WebBrowser loads when MONO_BROWSER_ENGINE=webkit:
+// no browser engine can be had here. It keeps the HTML it is given, so DocumentText reads it back, parses it
+// into a document element, a body and elements with their attributes and Click event, estimates the height of
+// the text for scrolling, and reports each document as loaded, so Navigated and DocumentCompleted fire.
+// It draws nothing, runs no script and fetches nothing; every other member does nothing or answers empty.
+using System;
+using System.Text;
+using System.Windows.Forms;
+using HarmonyLib;
+using Mono.WebBrowser;
+using Mono.WebBrowser.DOM;
+
+namespace Mono.WebKit
+{
+    /// <summary>The engine behind one WebBrowser control.</summary>
+    public class WebBrowser : IWebBrowser, INavigation
+    {
+        static WebBrowser()
+        {
+            // Mono's HtmlWindow.DomWindow throws instead of asking the engine; here it hands out the engine's window,
+            // which carries the mshtml window events.
+            new Harmony("mono-webkit").Patch(AccessTools.PropertyGetter(typeof(HtmlWindow), "DomWindow"),
+                new HarmonyMethod(typeof(WebBrowser), nameof(DomWindow)));
+        }
+
+        static bool DomWindow(IWindow ___window, ref object __result)
+        {
+            __result = ___window;
+            return false;
+        }
+
+        readonly Document document;
+        IntPtr handle;
+        bool loaded;
+
+        public WebBrowser()
+        {
+            document = new Document(this);
+        }
+
+        internal int Width { get; private set; }
+
+        internal int Height { get; private set; }
+
+        public bool Load(IntPtr handle, int width, int height)
+        {
+            this.handle = handle;
+            Resize(width, height);
+            return true;
+        }
+
+        public void Resize(int width, int height)
+        {
+            Width = width;
+            Height = height;
+        }
+
+        public void Render(byte[] data)
+        {
+            Render(Encoding.UTF8.GetString(data));
+        }
+
+        public void Render(string html)
+        {
+            Render(html, "about:blank", "text/html");
+        }
+
+        public void Render(string html, string uri, string contentType)
+        {
+            if (!loaded)
+            {
+                // The control hands out its Document only once a first, blank, document has finished loading.
+                loaded = true;
+                if (LoadFinished != null) LoadFinished(this, new LoadFinishedEventArgs("about:blank"));
+            }
+            document.Open(html, uri);
+            if (LoadCommited != null) LoadCommited(this, new LoadCommitedEventArgs(uri));
+            document.window.Raise("load");
+            if (LoadFinished != null) LoadFinished(this, new LoadFinishedEventArgs(uri));
+        }
+
+        /// <summary>Runs the action after the current event, as a browser raises its scroll events.</summary>
+        internal void Post(Action action)
+        {
+            Control control = Control.FromHandle(handle);
+            if (control != null && control.IsHandleCreated && !control.IsDisposed)
+                control.BeginInvoke(action);
+            else
+                action();
+        }
+
+        public void Shutdown() { }
+        public void FocusIn(FocusOption focus) { }
+        public void FocusOut() { }
+        public void Activate() { }
+        public void Deactivate() { }
+        public void ExecuteScript(string script) { }
+        public bool Initialized { get { return true; } }
+        public IWindow Window { get { return document.window; } }
+        public IDocument Document { get { return document; } }
+        public bool Offline { get; set; }
+        public INavigation Navigation { get { return this; } }
+
+#pragma warning disable 67
+        public event NodeEventHandler KeyDown, KeyPress, KeyUp, MouseClick, MouseDoubleClick, MouseDown, MouseEnter, MouseLeave, MouseMove, MouseUp;
+        public event EventHandler Focus;
+        public event CreateNewWindowEventHandler CreateNewWindow;
+        public event AlertEventHandler Alert;
+        public event LoadStartedEventHandler LoadStarted;
+        public event LoadCommitedEventHandler LoadCommited;
+        public event ProgressChangedEventHandler ProgressChanged;
+        public event LoadFinishedEventHandler LoadFinished;
+        public event StatusChangedEventHandler StatusChanged;
+        public event SecurityChangedEventHandler SecurityChanged;
+        public event ContextMenuEventHandler ContextMenuShown;
+        public event NavigationRequestedEventHandler NavigationRequested;
+#pragma warning restore 67
+
+        // Navigation: there is no history and nothing is fetched.
+        public bool Back() { return false; }
+        public bool Forward() { return false; }
+        public void Home() { }
+        public void Reload() { }
+        public void Reload(ReloadOption option) { }
+        public void Stop() { }
+        public void Go(int offset) { }
+        public void Go(int offset, bool relative) { }
+        public void Go(string url) { }
+        public void Go(string url, LoadFlags flags) { }
+        public bool CanGoBack { get { return false; } }
+        public bool CanGoForward { get { return false; } }
+        public int HistoryCount { get { return 0; } }
+    }
+}
