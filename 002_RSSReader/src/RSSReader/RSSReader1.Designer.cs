@@ -401,6 +401,7 @@ namespace RSSReader
             this.splitContainerRight.Size = new System.Drawing.Size(1167, 433);
             this.splitContainerRight.SplitterDistance = 854;
             this.splitContainerRight.TabIndex = 0;
+            this.splitContainerRight.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainer1_SplitterMoved);
             // 
             // splitContainerLeft
             // 
@@ -418,6 +419,7 @@ namespace RSSReader
             this.splitContainerLeft.Size = new System.Drawing.Size(854, 433);
             this.splitContainerLeft.SplitterDistance = 248;
             this.splitContainerLeft.TabIndex = 1;
+            this.splitContainerLeft.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainer2_SplitterMoved);
             // 
             // treeNews
             // 
@@ -812,12 +814,14 @@ namespace RSSReader
             this.добавитьВИзбранноеToolStripMenuItem.Name = "добавитьВИзбранноеToolStripMenuItem";
             this.добавитьВИзбранноеToolStripMenuItem.Size = new System.Drawing.Size(306, 22);
             this.добавитьВИзбранноеToolStripMenuItem.Text = "Добавить выделенные акты в \"Избранное\"";
+            this.добавитьВИзбранноеToolStripMenuItem.Click += new System.EventHandler(this.добавитьВИзбранноеToolStripMenuItem_Click);
             // 
             // удалитьВыделенныеАктыToolStripMenuItem
             // 
             this.удалитьВыделенныеАктыToolStripMenuItem.Name = "удалитьВыделенныеАктыToolStripMenuItem";
             this.удалитьВыделенныеАктыToolStripMenuItem.Size = new System.Drawing.Size(306, 22);
             this.удалитьВыделенныеАктыToolStripMenuItem.Text = "Удалить выделенные акты";
+            this.удалитьВыделенныеАктыToolStripMenuItem.Click += new System.EventHandler(this.удалитьВыделенныеАктыToolStripMenuItem_Click);
             // 
             // contextMenu
             // 
@@ -831,6 +835,7 @@ namespace RSSReader
             this.restoreSubMenuItem.Name = "restoreSubMenuItem";
             this.restoreSubMenuItem.Size = new System.Drawing.Size(155, 22);
             this.restoreSubMenuItem.Text = "Восстановить";
+            this.restoreSubMenuItem.Click += new System.EventHandler(this.restoreSubMenuItem_Click);
             // 
             // timerUpdate
             // 
@@ -857,6 +862,7 @@ namespace RSSReader
             this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
             this.Text = "Нормативные акты для бухгалтера";
             this.Load += new System.EventHandler(this.RSSReader_Load);
+            this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.RSSReader_FormClosed);
             this.pnlTop.ResumeLayout(false);
             ((System.ComponentModel.ISupportInitialize)(this.puctTopRight)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictTopLeft)).EndInit();

@@ -180,6 +180,7 @@ namespace RSSReader
                                     "Ошибка",
                                     MessageBoxButtons.OK, MessageBoxIcon.Error);
                 Close();
+                return;
             }
          
 
@@ -1034,15 +1035,57 @@ namespace RSSReader
         }
         private void restoreSubMenuItem_Click(object sender, EventArgs e)
         {
-            
+            if (_nowMode == NewsType.Favourite)
+            {
+                foreach (int id in SelectedNewsIds())
+                {
+                    DB.RemoveNewsFromFavourite(_db, id);
+                }
+            }
+            else
+            {
+                foreach (DataRowView row in (DataView)dxGridNews.DataSource)
+                {
+                    if (Convert.ToInt32(row["Status"]) == (int)Data.Statuses.NotReaded)
+                    {
+                        DB.UpdateNewsReaded(_db, Convert.ToInt32(row["ID"]));
+                    }
+                }
+            }
+            FillGridNews();
+            MarkAllUnread();
         }
         private void удалитьВыделенныеАктыToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            
+            dxGridViewNews_KeyUp(sender, new KeyEventArgs(Keys.Delete));
         }
         private void добавитьВИзбранноеToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            
+            foreach (int id in SelectedNewsIds())
+            {
+                if (_nowMode == NewsType.Removed)
+                {
+                    DB.RestoreNewsFromBasket(_db, id);
+                }
+                else
+                {
+                    DB.MakeNewsFavourite(_db, id);
+                }
+            }
+            FillGridNews();
+            MarkAllUnread();
+        }
+        private List<int> SelectedNewsIds()
+        {
+            List<int> ids = new List<int>();
+            foreach (int handle in dxGridViewNews.GetSelectedRows())
+            {
+                if (handle > -1)
+                {
+                    ids.Add(Convert.ToInt32(dxGridViewNews.GetRowCellValue(handle, "ID")));
+                }
+            }
+            return ids;
         }
         /// <summary>
         /// рисование дерева
@@ -1239,6 +1282,17 @@ namespace RSSReader
             contentWB1.Document.Body.ScrollIntoView(false);
             _actHeight = contentWB1.Document.Body.ScrollRectangle.Height;
             contentWB1.Document.Body.ScrollIntoView(true);
+        }
+
+        private void contentWB1_DocumentCompleted(object sender, WebBrowserDocumentCompletedEventArgs e)
+        {
+            _ievents3 = (HTMLWindowEvents2_Event)contentWB1.Document.Window.DomWindow;
+            _ievents3.onscroll += new HTMLWindowEvents2_onscrollEventHandler(ievents3_onscroll);
+            HtmlElement buyLink = contentWB1.Document.GetElementById("buyLink");
+            if (buyLink != null)
+            {
+                buyLink.Click += new HtmlElementEventHandler(WebLink_Click);
+            }
         }
 
         private void ievents3_onscroll(IHTMLEventObj pEvtObj)

@@ -56,7 +56,7 @@ namespace RSSReader
             this.txtTelephone.Text = Settings.Default.p5;
             this.CompanyTextBox.Text = Settings.Default.p7;
             this.INNTextBox.Text = Settings.Default.p8;
-            string path = Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(@"\")) + @"\orders\oferta.rtf";
+            string path = Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf(Path.DirectorySeparatorChar)) + @"\orders\oferta.rtf";
             this.txtContract.LoadFile(path);
             if (paymethod != Buy.PayMethod.Check)
             {

@@ -161,11 +161,11 @@ namespace RSSReader {
                     DialogResult result = dialog1.ShowDialog();
                     if (result == DialogResult.OK)
                     {
-                        // Cuts the executable path at its last backslash, leaving its folder, so
+                        // Cuts the executable path at its last directory separator, leaving its folder, so
                         // templates are found next to the program whatever the current directory
                         // is.
                         string str = System.Windows.Forms.Application.ExecutablePath;
-                        str = str.Substring(0, str.LastIndexOf(@"\"));
+                        str = str.Substring(0, str.LastIndexOf(Path.DirectorySeparatorChar));
                         string destFileName = dialog1.FileName;
                         // Overwrite is on, so an existing file at the chosen path is replaced
                         // without a further prompt; the template itself is only read.
@@ -230,7 +230,7 @@ namespace RSSReader {
                         return;
                     }
                     string str2 = System.Windows.Forms.Application.ExecutablePath;
-                    str2 = str2.Substring(0, str2.LastIndexOf(@"\"));
+                    str2 = str2.Substring(0, str2.LastIndexOf(Path.DirectorySeparatorChar));
                     string str3 = dialog2.FileName;
                     File.Copy(str2 + @"\orders\" + "Счет-год.xls", str3, true);
                     this.ExFile = str3;
@@ -272,7 +272,7 @@ namespace RSSReader {
                         return;
                     }
                     string str4 = System.Windows.Forms.Application.ExecutablePath;
-                    str4 = str4.Substring(0, str4.LastIndexOf(@"\"));
+                    str4 = str4.Substring(0, str4.LastIndexOf(Path.DirectorySeparatorChar));
                     string str5 = dialog3.FileName;
                     File.Copy(str4 + @"\orders\" + "Квитанция-месяц.xls", str5, true);
                     this.ExFile = str5;
@@ -328,7 +328,7 @@ namespace RSSReader {
                         return;
                     }
                     string str6 = System.Windows.Forms.Application.ExecutablePath;
-                    str6 = str6.Substring(0, str6.LastIndexOf(@"\"));
+                    str6 = str6.Substring(0, str6.LastIndexOf(Path.DirectorySeparatorChar));
                     string str7 = dialog4.FileName;
                     File.Copy(str6 + @"\orders\" + "Счет-месяц.xls", str7, true);
                     this.ExFile = str7;

@@ -1,0 +1,105 @@
+using System;
+using System.Data;
+using System.Data.SQLite;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using DevExpress.XtraGrid.Views.Grid;
+using RSSReader;
+using Xunit;
+
+namespace RSSReader1.Tests
+{
+    /// <summary>
+    /// The main window as the program starts it, in a folder holding rssDB.sl3, against a server of the
+    /// test's own (the publisher's addresses are pointed at it); then its context menus.
+    /// </summary>
+    public class FormTests : IDisposable
+    {
+        private const string Acts = @"<rss version=""2.0""><channel><title>t</title>
+<item><docID>Федеральные законы. Указы</docID><FULLNAME>О налогах</FULLNAME><ministryName>Правительства РФ</ministryName>
+<number>305-ФЗ</number><otchisla>12.12.2026</otchisla><DOCSAUTHOR>Президент</DOCSAUTHOR><fulltext></fulltext><COMMAUTHOR></COMMAUTHOR>
+<description>Текст</description><ifcommentyes></ifcommentyes><ID>1</ID><link></link><pubDate>2026-12-12T09:30:00</pubDate></item>
+<item><docID>Письма министерств</docID><FULLNAME>О взносах</FULLNAME><ministryName>Министерства финансов РФ</ministryName>
+<number>03-04</number><otchisla>05.12.2026</otchisla><DOCSAUTHOR>Директор</DOCSAUTHOR><fulltext></fulltext><COMMAUTHOR></COMMAUTHOR>
+<description>Письмо</description><ifcommentyes></ifcommentyes><ID>2</ID><link></link><pubDate>2026-12-05T10:00:00</pubDate></item>
+</channel></rss>";
+
+        private readonly string _folder = Path.Combine(Path.GetTempPath(), "rssreader1-" + Guid.NewGuid().ToString("N"));
+        private readonly string _startFolder = Directory.GetCurrentDirectory();
+
+        public FormTests()
+        {
+            Directory.CreateDirectory(_folder);
+            using (SQLiteConnection connection = new SQLiteConnection("Data Source=" + Path.Combine(_folder, "rssDB.sl3")))
+            {
+                connection.Open();
+                new SQLiteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "rssDB.sql")), connection).ExecuteNonQuery();
+            }
+            Directory.SetCurrentDirectory(_folder);
+        }
+
+        public void Dispose()
+        {
+            Directory.SetCurrentDirectory(_startFolder);
+            SQLiteConnection.ClearAllPools();
+            Directory.Delete(_folder, true);
+        }
+
+        private static T Field<T>(object form, string name)
+        {
+            return (T)typeof(RSSReader.RSSReader1).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
+        }
+
+        private static void Call(object form, string handler)
+        {
+            typeof(RSSReader.RSSReader1).GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
+        }
+
+        [Fact]
+        public void StartStoresTheUpdateAndTheContextMenusDoWhatTheirTextsSay()
+        {
+            using (TestServer server = new TestServer((path, body) => path.Contains("programm_type") ? Tuple.Create(403, "refused")
+                : Tuple.Create(200, body.StartsWith("type=update") ? Acts : path.Contains("message") ? "<rss><channel></channel></rss>" : "OK")))
+            using (RSSReader.RSSReader1 form = new RSSReader.RSSReader1())
+            {
+                foreach (string name in new[] { "rssMainFlowUrl", "rssPaidDateUrl", "rssMessagesUrl" })
+                {
+                    FieldInfo field = typeof(RSSReader.RSSReader1).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance);
+                    field.SetValue(form, ((string)field.GetValue(form)).Replace("http://news-publisher.example/", server.Url));
+                }
+                form.Show();
+
+                TreeNode all = Field<TreeView>(form, "treeNews").Nodes[0];
+                GridView grid = Field<GridView>(form, "dxGridViewNews");
+                SQLiteDatabase db = new SQLiteDatabase(Path.Combine(_folder, "rssDB.sl3"));
+                Assert.Equal("Все документы (2)", all.Text);
+                Assert.True(all.Nodes["DocLaws"].NodeFont.Bold);
+                Assert.Equal("О налогах", ((DataView)grid.DataSource)[0]["Title"]);
+                Assert.True(Field<Button>(form, "btnBuy").Visible);
+
+                Call(form, "добавитьВИзбранноеToolStripMenuItem_Click");
+                Assert.Equal("О налогах", DB.GetFavouriteNews(db)[0]["Title"]);
+
+                Call(form, "restoreSubMenuItem_Click");
+                Assert.Equal("Все документы (1)", all.Text);
+                Assert.Equal("Федеральные законы. Указы", all.Nodes["DocLaws"].Text);
+
+                Call(form, "btnFavourite_Click");
+                grid.SelectRow(0);
+                Call(form, "restoreSubMenuItem_Click");
+                Assert.Empty(DB.GetFavouriteNews(db));
+
+                int id = Convert.ToInt32(DB.GetNewsForGroup(db, 4)[0]["ID"]);
+                DB.PutNewsIntoBasket(db, id);
+                Call(form, "btnCart_Click");
+                grid.SelectRow(0);
+                Call(form, "добавитьВИзбранноеToolStripMenuItem_Click");
+                Assert.Empty(DB.GetRemovedNews(db));
+                Assert.Equal(id, Convert.ToInt32(DB.GetNewsForGroup(db, 4)[0]["ID"]));
+                form.Close();
+            }
+        }
+    }
+}
