@@ -107,6 +107,7 @@ Public Class AppTests
             Assert.False(form.DataGridView1.Columns("link").Visible Or form.DataGridView1.Columns("id").Visible Or
                          form.DataGridView1.Columns("description").Visible)
             Assert.Equal("Site", form.ToolStripTextBox1.Text)
+            Assert.True(form.ToolStripTextBox1.Bounds.Width > 0)
             form.Close()
         End Using
     End Sub

@@ -234,6 +234,7 @@ Partial Class Form1
         'MenuStrip1
         '
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.文件ToolStripMenuItem, Me.工具ToolStripMenuItem, Me.帮助ToolStripMenuItem, Me.ToolStripTextBox1})
+        Me.MenuStrip1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(528, 27)
@@ -242,6 +243,7 @@ Partial Class Form1
         '
         'ToolStripTextBox1
         '
+        Me.ToolStripTextBox1.AutoSize = False
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.ReadOnly = True
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 23)
