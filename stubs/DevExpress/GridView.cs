@@ -443,6 +443,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             _rows = rows;
             _selected.Clear();
             _focused = _anchor = rows.Count > 0 ? 0 : InvalidRowHandle;
+            if (rows.Count > 0) _selected.Add(0); // the focused row is the selected one
             TopRowIndex = _top;
         }
 
