@@ -131,7 +131,8 @@ namespace Mono.WebKit
     /// <summary>The page: the HTML as it was given, and the elements parsed from it.</summary>
     public class Document : Node, IDocument
     {
-        const int LineHeight = 18, CharWidth = 7;
+        internal const int LineHeight = 18;
+        const int CharWidth = 7;
         static readonly Regex Token = new Regex(@"<!--.*?(?:-->|$)|<[!?][^>]*>|<(/?)([a-zA-Z][^\s/>]*)((?:[^>""']|""[^""]*""|'[^']*')*)>", RegexOptions.Singleline);
         static readonly Regex Hidden = new Regex(@"<(script|style|head|title)\b.*?</\1\s*>|<!--.*?-->", RegexOptions.Singleline | RegexOptions.IgnoreCase);
         static readonly Regex Break = new Regex(@"<(br|/?(p|div|tr|li|h[1-6]|table|ul|ol|dl|dt|dd|blockquote|pre|hr))\b[^>]*>", RegexOptions.IgnoreCase);
@@ -156,11 +157,11 @@ namespace Mono.WebKit
         internal WebBrowser Browser { get { return browser; } }
 
         /// <summary>Shows the given HTML in place of the page before; handlers set on the page before are gone.</summary>
-        internal void Open(string html, string url)
+        internal void Open(string html, string url, int top = 0)
         {
             source = html ?? "";
             Url = url;
-            scrollTop = 0;
+            scrollTop = top;
             scriptTarget = null;
             handlers.Clear();
             window.Clear();

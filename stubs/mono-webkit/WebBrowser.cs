@@ -13,7 +13,7 @@ using Mono.WebBrowser.DOM;
 namespace Mono.WebKit
 {
     /// <summary>The engine behind one WebBrowser control.</summary>
-    public class WebBrowser : IWebBrowser, INavigation
+    public class WebBrowser : IWebBrowser, INavigation, IMessageFilter
     {
         static WebBrowser()
         {
@@ -46,7 +46,15 @@ namespace Mono.WebKit
         {
             this.handle = handle;
             Resize(width, height);
+            Application.AddMessageFilter(this);
             return true;
+        }
+
+        /// <summary>The mouse wheel over the pane scrolls the page, three lines a notch.</summary>
+        public bool PreFilterMessage(ref Message m)
+        {
+            if (m.Msg == 0x20A && m.HWnd == handle) document.ScrollTop -= (short)((long)m.WParam >> 16) / 120 * 3 * Mono.WebKit.Document.LineHeight;
+            return false;
         }
 
         public void Resize(int width, int height)
@@ -89,7 +97,7 @@ namespace Mono.WebKit
                 action();
         }
 
-        public void Shutdown() { }
+        public void Shutdown() { Application.RemoveMessageFilter(this); }
         public void FocusIn(FocusOption focus) { }
         public void FocusOut() { }
         public void Activate() { }
@@ -120,8 +128,16 @@ namespace Mono.WebKit
         public bool Back() { return false; }
         public bool Forward() { return false; }
         public void Home() { }
-        public void Reload() { }
-        public void Reload(ReloadOption option) { }
+        public void Reload() { Reload(ReloadOption.None); }
+
+        /// <summary>Loads the page again where it was scrolled to. Mono's WebBrowser forgets its Document on Refresh, which it
+        /// calls whenever its form is enabled or disabled (around every modal dialog), until the page has loaded again.</summary>
+        public void Reload(ReloadOption option)
+        {
+            document.Open(document.source, document.Url, document.ScrollTop);
+            document.window.Raise("load");
+            if (LoadFinished != null) LoadFinished(this, new LoadFinishedEventArgs(document.Url));
+        }
         public void Stop() { }
         public void Go(int offset) { }
         public void Go(int offset, bool relative) { }
