@@ -21,6 +21,20 @@ namespace Mono.WebKit
             // which carries the mshtml window events.
             new Harmony("mono-webkit").Patch(AccessTools.PropertyGetter(typeof(HtmlWindow), "DomWindow"),
                 new HarmonyMethod(typeof(WebBrowser), nameof(DomWindow)));
+            // Mono's WebBrowser.ShowPrintPreviewDialog throws NotImplementedException; here it shows the preview
+            // dialog over an empty page, as this engine draws nothing.
+            new Harmony("mono-webkit").Patch(AccessTools.Method(typeof(System.Windows.Forms.WebBrowser), "ShowPrintPreviewDialog"),
+                new HarmonyMethod(typeof(WebBrowser), nameof(ShowPrintPreviewDialog)));
+        }
+
+        static bool ShowPrintPreviewDialog()
+        {
+            using (PrintPreviewDialog dialog = new PrintPreviewDialog())
+            {
+                dialog.Document = new System.Drawing.Printing.PrintDocument();
+                dialog.ShowDialog();
+            }
+            return false;
         }
 
         static bool DomWindow(IWindow ___window, ref object __result)
