@@ -13,7 +13,9 @@ namespace RSSReader1.Tests
 {
     /// <summary>
     /// The main window as the program starts it, in a folder holding rssDB.sl3, against a server of the
-    /// test's own (the publisher's addresses are pointed at it); then its context menus.
+    /// test's own (the publisher's addresses are pointed at it); then its context menus, and the content pane
+    /// (through the browser engine stand-in): a clicked act's text, also after a dialog has disabled the window,
+    /// and Font + and -.
     /// </summary>
     public class FormTests : IDisposable
     {
@@ -24,6 +26,15 @@ namespace RSSReader1.Tests
 <item><docID>Письма министерств</docID><FULLNAME>О взносах</FULLNAME><ministryName>Министерства финансов РФ</ministryName>
 <number>03-04</number><otchisla>05.12.2026</otchisla><DOCSAUTHOR>Директор</DOCSAUTHOR><fulltext></fulltext><COMMAUTHOR></COMMAUTHOR>
 <description>Письмо</description><ifcommentyes></ifcommentyes><ID>2</ID><link></link><pubDate>2026-12-05T10:00:00</pubDate></item>
+</channel></rss>";
+
+        private const string ActsOfOneGroup = @"<rss version=""2.0""><channel><title>t</title>
+<item><docID>Федеральные законы. Указы</docID><FULLNAME>О налогах</FULLNAME><ministryName>Правительства РФ</ministryName>
+<number>305-ФЗ</number><otchisla>12.12.2026</otchisla><DOCSAUTHOR>Президент</DOCSAUTHOR><fulltext></fulltext><COMMAUTHOR></COMMAUTHOR>
+<description>Текст закона</description><ifcommentyes>1</ifcommentyes><ID>1</ID><link></link><pubDate>2026-12-12T09:30:00</pubDate></item>
+<item><docID>Федеральные законы. Указы</docID><FULLNAME>О взносах</FULLNAME><ministryName>Правительства РФ</ministryName>
+<number>306-ФЗ</number><otchisla>05.12.2026</otchisla><DOCSAUTHOR>Президент</DOCSAUTHOR><fulltext></fulltext><COMMAUTHOR></COMMAUTHOR>
+<description>Текст о взносах</description><ifcommentyes></ifcommentyes><ID>2</ID><link></link><pubDate>2026-12-05T10:00:00</pubDate></item>
 </channel></rss>";
 
         private readonly string _folder = Path.Combine(Path.GetTempPath(), "rssreader1-" + Guid.NewGuid().ToString("N"));
@@ -52,25 +63,38 @@ namespace RSSReader1.Tests
             return (T)typeof(RSSReader.RSSReader1).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
         }
 
-        private static void Call(object form, string handler)
+        private static void Call(object form, string handler, params object[] args)
         {
-            typeof(RSSReader.RSSReader1).GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
+            typeof(RSSReader.RSSReader1).GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance)
+                .Invoke(form, args.Length > 0 ? args : new object[] { null, EventArgs.Empty });
+        }
+
+        /// <summary>A server that refuses the licence and answers the main flow with the acts given.</summary>
+        private static TestServer Publisher(string acts)
+        {
+            return new TestServer((path, body) => path.Contains("programm_type") ? Tuple.Create(403, "refused")
+                : Tuple.Create(200, body.StartsWith("type=update") ? acts : path.Contains("message") ? "<rss><channel></channel></rss>" : "OK"));
+        }
+
+        /// <summary>The main window, its publisher's addresses pointed at the server, shown.</summary>
+        private static RSSReader.RSSReader1 Open(TestServer server)
+        {
+            RSSReader.RSSReader1 form = new RSSReader.RSSReader1();
+            foreach (string name in new[] { "rssMainFlowUrl", "rssPaidDateUrl", "rssMessagesUrl" })
+            {
+                FieldInfo field = typeof(RSSReader.RSSReader1).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance);
+                field.SetValue(form, ((string)field.GetValue(form)).Replace("http://news-publisher.example/", server.Url));
+            }
+            form.Show();
+            return form;
         }
 
         [Fact]
         public void StartStoresTheUpdateAndTheContextMenusDoWhatTheirTextsSay()
         {
-            using (TestServer server = new TestServer((path, body) => path.Contains("programm_type") ? Tuple.Create(403, "refused")
-                : Tuple.Create(200, body.StartsWith("type=update") ? Acts : path.Contains("message") ? "<rss><channel></channel></rss>" : "OK")))
-            using (RSSReader.RSSReader1 form = new RSSReader.RSSReader1())
+            using (TestServer server = Publisher(Acts))
+            using (RSSReader.RSSReader1 form = Open(server))
             {
-                foreach (string name in new[] { "rssMainFlowUrl", "rssPaidDateUrl", "rssMessagesUrl" })
-                {
-                    FieldInfo field = typeof(RSSReader.RSSReader1).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance);
-                    field.SetValue(form, ((string)field.GetValue(form)).Replace("http://news-publisher.example/", server.Url));
-                }
-                form.Show();
-
                 TreeNode all = Field<TreeView>(form, "treeNews").Nodes[0];
                 GridView grid = Field<GridView>(form, "dxGridViewNews");
                 SQLiteDatabase db = new SQLiteDatabase(Path.Combine(_folder, "rssDB.sl3"));
@@ -98,6 +122,36 @@ namespace RSSReader1.Tests
                 Call(form, "добавитьВИзбранноеToolStripMenuItem_Click");
                 Assert.Empty(DB.GetRemovedNews(db));
                 Assert.Equal(id, Convert.ToInt32(DB.GetNewsForGroup(db, 4)[0]["ID"]));
+                form.Close();
+            }
+        }
+
+        [Fact]
+        public void AClickedActGoesToThePaneWhoseFontGrowsAndShrinks()
+        {
+            using (TestServer server = Publisher(ActsOfOneGroup))
+            using (RSSReader.RSSReader1 form = Open(server))
+            {
+                WebBrowser pane = Field<WebBrowser>(form, "contentWB1");
+                GridView grid = Field<GridView>(form, "dxGridViewNews");
+                Assert.Contains("Текст закона", pane.DocumentText);
+
+                // A dialog disables the window and enables it again (Mono's WebBrowser refreshes then).
+                form.Enabled = false;
+                form.Enabled = true;
+                Call(form, "dxGridViewNews_RowCellClick", grid, new RowCellClickEventArgs(new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0), 1, grid.Columns["Title"]));
+                string act = pane.DocumentText;
+                Assert.Contains("Текст о взносах", act);
+                Assert.Contains(Directory.GetCurrentDirectory(), act);
+                Assert.NotNull(pane.Document.Body);
+
+                Call(form, "buttonFontPlus_Click");
+                Assert.Equal("<big>" + act + "</big>", pane.DocumentText);
+                Call(form, "buttonFontMinus_Click");
+                Call(form, "buttonFontMinus_Click");
+                Assert.Equal("<small>" + act + "</small>", pane.DocumentText);
+                Call(form, "buttonFontMinus_Click");
+                Assert.Equal("<small>" + act + "</small>", pane.DocumentText);
                 form.Close();
             }
         }
