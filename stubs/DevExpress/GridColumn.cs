@@ -60,11 +60,15 @@ namespace DevExpress.XtraGrid.Columns
             }
         }
 
-        /// <summary>A grouped column (index 0 and up) is not shown as a column.</summary>
+        /// <summary>A grouped column (index 0 and up) is not shown as a column: the view groups its rows by it.</summary>
         public int GroupIndex
         {
             get { return _groupIndex; }
-            set { _groupIndex = value; Changed(); }
+            set
+            {
+                _groupIndex = value;
+                if (View != null) View.Sort();
+            }
         }
 
         public ColumnSortOrder SortOrder
@@ -139,8 +143,10 @@ namespace DevExpress.XtraGrid.Columns
             return _columns.Find(c => c.FieldName == fieldName);
         }
 
+        /// <summary>A new column of the field; the field's column when it has one already.</summary>
         public GridColumn AddField(string fieldName)
         {
+            if (this[fieldName] != null) return this[fieldName];
             var column = new GridColumn { FieldName = fieldName, View = _view, Collection = this };
             _columns.Add(column);
             VisibleOrder.Add(column);

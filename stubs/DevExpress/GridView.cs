@@ -2,8 +2,10 @@
 // RSSReader1's calls. GridView keeps the rows of the control's DataView (sorted by a column's SortOrder), their
 // selection and focus, paints a header and the rows with Graphics (raising RowStyle and CustomDrawCell for each,
 // CustomDrawEmptyForeground when there are none), raises RowCellClick, RowClick, KeyUp and ColumnWidthChanged from
-// the mouse and the keys, and writes and reads its column widths in an XML file. Grouping is not done: a grouped
-// column is simply not shown, and the grouping and group-row events are accepted but never raised.
+// the mouse and the keys, and writes and reads its column widths in an XML file. Rows are grouped by the column of
+// GroupIndex 0 and up: data rows keep handles 0 and up, in group order (CustomColumnGroup) and then sort order; the
+// row of each group (handles -1, -2, ...) shows the text that CustomColumnDisplayText and CustomDrawGroupRow give it,
+// and the groups' data rows are shown once ExpandAllGroups is called.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -18,6 +20,7 @@ using DevExpress.Data;
 using DevExpress.Utils;
 using DevExpress.XtraGrid.Columns;
 using DevExpress.XtraGrid.Views.Base;
+using DevExpress.XtraGrid.Views.Grid.ViewInfo;
 
 namespace DevExpress.XtraGrid.Views.Base
 {
@@ -210,6 +213,9 @@ namespace DevExpress.XtraGrid.Views.Grid
         private const int MinColumnWidth = 20;
 
         private List<DataRowView> _rows = new List<DataRowView>();
+        private List<int> _visible;
+        private readonly List<object> _groupValues = new List<object>();
+        private bool _groupsExpanded;
         private readonly Dictionary<DataRow, Dictionary<string, object>> _unbound = new Dictionary<DataRow, Dictionary<string, object>>();
         private readonly List<int> _selected = new List<int>();
         private int _focused = InvalidRowHandle;
@@ -236,10 +242,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowCellCustomDrawEventHandler CustomDrawCell;
         public event CustomDrawEventHandler CustomDrawEmptyForeground;
         public event CustomColumnDataEventHandler CustomUnboundColumnData;
-#pragma warning disable 67 // No rows are grouped, so these are accepted and never raised.
         public event RowObjectCustomDrawEventHandler CustomDrawGroupRow;
         public event CustomColumnSortEventHandler CustomColumnGroup;
-#pragma warning restore 67
         public event CustomColumnDisplayTextEventHandler CustomColumnDisplayText;
         public event RowClickEventHandler RowClick;
         public event RowCellClickEventHandler RowCellClick;
@@ -283,7 +287,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             get { return _top; }
             set
             {
-                _top = Math.Max(0, Math.Min(value, _rows.Count - VisibleRowCount));
+                _top = Math.Max(0, Math.Min(value, VisibleRows().Count - VisibleRowCount));
                 UpdateScrollBar();
                 Invalidate();
             }
@@ -362,18 +366,24 @@ namespace DevExpress.XtraGrid.Views.Grid
             FocusedRowHandle = _focused + delta;
         }
 
+        /// <summary>0 for a group row (one level of grouping is done), 1 for a data row under a grouping.</summary>
         public int GetRowLevel(int rowHandle)
         {
-            return 0;
+            return rowHandle >= 0 && GroupColumn != null ? 1 : 0;
         }
 
         public object GetGroupRowValue(int rowHandle)
         {
-            return null;
+            int group = -rowHandle - 1;
+            VisibleRows();
+            return rowHandle < 0 && group < _groupValues.Count ? _groupValues[group] : null;
         }
 
         public void ExpandAllGroups()
         {
+            _groupsExpanded = true;
+            Invalidate();
+            TopRowIndex = _top;
         }
 
         public void SaveLayoutToXml(string xmlFile)
@@ -408,7 +418,46 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         internal void Invalidate()
         {
+            _visible = null;
             if (GridControl != null) GridControl.Invalidate();
+        }
+
+        /// <summary>The column the rows are grouped by, or null.</summary>
+        private GridColumn GroupColumn
+        {
+            get { return Columns.Where(c => c.GroupIndex >= 0).OrderBy(c => c.GroupIndex).FirstOrDefault(); }
+        }
+
+        private int CompareGroups(GridColumn column, object a, object b)
+        {
+            if (column == null) return 0;
+            var e = new CustomColumnSortEventArgs(column, a, b);
+            if (CustomColumnGroup != null) CustomColumnGroup(this, e);
+            return e.Handled ? e.Result : CompareValues(a, b);
+        }
+
+        /// <summary>The rows shown, top to bottom: each group's row and, once the groups are expanded, its data rows.</summary>
+        private List<int> VisibleRows()
+        {
+            if (_visible != null) return _visible;
+            var visible = new List<int>();
+            GridColumn column = GroupColumn;
+            _groupValues.Clear();
+            for (int i = 0; i < _rows.Count; i++)
+            {
+                if (column != null)
+                {
+                    object value = GetRowCellValue(i, column.FieldName);
+                    if (_groupValues.Count == 0 || CompareGroups(column, _groupValues[_groupValues.Count - 1], value) != 0)
+                    {
+                        _groupValues.Add(value);
+                        visible.Add(-_groupValues.Count);
+                    }
+                    if (!_groupsExpanded) continue;
+                }
+                visible.Add(i);
+            }
+            return _visible = visible;
         }
 
         /// <summary>The control's DataSource changed: take its rows, add columns for new fields, start at the first row.</summary>
@@ -425,22 +474,26 @@ namespace DevExpress.XtraGrid.Views.Grid
             _unbound.Clear();
             _selected.Clear();
             _top = 0;
+            _groupsExpanded = false;
             Sort();
         }
 
+        /// <summary>Orders the rows by their group, then by the sort column.</summary>
         internal void Sort()
         {
             var view = DataSource as DataView;
-            List<DataRowView> rows = view == null ? new List<DataRowView>() : view.Cast<DataRowView>().ToList();
-            GridColumn sortColumn = Columns.FirstOrDefault(c => c.SortOrder != ColumnSortOrder.None);
+            List<DataRowView> rows = _rows = view == null ? new List<DataRowView>() : view.Cast<DataRowView>().ToList();
+            GridColumn sortColumn = Columns.FirstOrDefault(c => c.SortOrder != ColumnSortOrder.None), groupColumn = GroupColumn;
+            object[] groups = rows.Select((r, i) => groupColumn == null ? null : GetRowCellValue(i, groupColumn.FieldName)).ToArray();
+            IOrderedEnumerable<int> order = Enumerable.Range(0, rows.Count)
+                .OrderBy(i => groups[i], Comparer<object>.Create((a, b) => CompareGroups(groupColumn, a, b)));
             if (sortColumn != null)
             {
                 Comparer<object> comparer = Comparer<object>.Create(CompareValues);
-                Func<DataRowView, object> key = r => r.Row.Table.Columns.Contains(sortColumn.FieldName) ? r.Row[sortColumn.FieldName] : null;
-                rows = (sortColumn.SortOrder == ColumnSortOrder.Descending
-                    ? rows.OrderByDescending(key, comparer) : rows.OrderBy(key, comparer)).ToList();
+                Func<int, object> key = i => rows[i].Row.Table.Columns.Contains(sortColumn.FieldName) ? rows[i].Row[sortColumn.FieldName] : null;
+                order = sortColumn.SortOrder == ColumnSortOrder.Descending ? order.ThenByDescending(key, comparer) : order.ThenBy(key, comparer);
             }
-            _rows = rows;
+            _rows = rows = order.Select(i => rows[i]).ToList();
             _selected.Clear();
             _focused = _anchor = rows.Count > 0 ? 0 : InvalidRowHandle;
             if (rows.Count > 0) _selected.Add(0); // the focused row is the selected one
@@ -468,7 +521,7 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         private string GetDisplayText(int rowHandle, GridColumn column)
         {
-            object value = GetRowCellValue(rowHandle, column.FieldName);
+            object value = rowHandle < 0 ? GetGroupRowValue(rowHandle) : GetRowCellValue(rowHandle, column.FieldName);
             string text = Convert.ToString(value, CultureInfo.CurrentCulture);
             if (CustomColumnDisplayText == null) return text;
             var e = new CustomColumnDisplayTextEventArgs(column, rowHandle, value, text);
@@ -495,17 +548,19 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             if (GridControl == null) return;
             VScrollBar bar = GridControl.RowScrollBar;
-            _scrollBarShown = _rows.Count > VisibleRowCount;
+            int count = VisibleRows().Count;
+            _scrollBarShown = count > VisibleRowCount;
             bar.Visible = _scrollBarShown;
-            bar.Maximum = Math.Max(0, _rows.Count - 1);
+            bar.Maximum = Math.Max(0, count - 1);
             bar.LargeChange = VisibleRowCount;
             bar.Value = _top;
         }
 
         private void MakeVisible(int rowHandle)
         {
-            if (rowHandle < _top) TopRowIndex = rowHandle;
-            else if (rowHandle >= _top + VisibleRowCount) TopRowIndex = rowHandle - VisibleRowCount + 1;
+            int index = VisibleRows().IndexOf(rowHandle);
+            if (index >= 0 && index < _top) TopRowIndex = index;
+            else if (index >= _top + VisibleRowCount) TopRowIndex = index - VisibleRowCount + 1;
             else Invalidate();
         }
 
@@ -578,8 +633,15 @@ namespace DevExpress.XtraGrid.Views.Grid
                 return;
             }
 
-            for (int row = _top, y = rowHeight; row < _rows.Count && y < height; row++, y += rowHeight)
+            List<int> visible = VisibleRows();
+            for (int index = _top, y = rowHeight; index < visible.Count && y < height; index++, y += rowHeight)
             {
+                int row = visible[index];
+                if (row < 0)
+                {
+                    PaintGroupRow(g, row, new Rectangle(0, y, width, rowHeight), format);
+                    continue;
+                }
                 var appearance = new AppearanceObject { Font = font, ForeColor = GridControl.ForeColor };
                 if (RowStyle != null) RowStyle(this, new RowStyleEventArgs(row, appearance));
                 if (!appearance.BackColor.IsEmpty)
@@ -606,6 +668,22 @@ namespace DevExpress.XtraGrid.Views.Grid
                 {
                     ControlPaint.DrawFocusRectangle(g, new Rectangle(0, y, width, rowHeight - 1));
                 }
+            }
+        }
+
+        /// <summary>A group's row: the text of its value, which CustomDrawGroupRow may change, in the appearance it sets.</summary>
+        private void PaintGroupRow(Graphics g, int rowHandle, Rectangle bounds, StringFormat format)
+        {
+            var appearance = new AppearanceObject { Font = GridControl.Font, ForeColor = GridControl.ForeColor, BackColor = SystemColors.Control };
+            var info = new GridGroupRowInfo { Column = GroupColumn, RowHandle = rowHandle };
+            info.GroupText = GetDisplayText(rowHandle, info.Column);
+            var e = new RowObjectCustomDrawEventArgs(g, bounds, appearance, info);
+            if (CustomDrawGroupRow != null) CustomDrawGroupRow(this, e);
+            if (e.Handled) return;
+            using (var brush = new SolidBrush(appearance.BackColor)) g.FillRectangle(brush, bounds);
+            using (var brush = new SolidBrush(appearance.ForeColor))
+            {
+                g.DrawString(info.GroupText, appearance.Font, brush, Rectangle.Inflate(bounds, -3, 0), format);
             }
         }
 
@@ -637,9 +715,11 @@ namespace DevExpress.XtraGrid.Views.Grid
                 _sized = false;
                 return;
             }
-            int row = _top + (e.Y - rowHeight) / rowHeight;
+            List<int> visible = VisibleRows();
+            int index = _top + (e.Y - rowHeight) / rowHeight;
             GridColumn column = ColumnAt(e.X);
-            if (row >= _rows.Count || column == null) return;
+            if (index >= visible.Count || visible[index] < 0 || column == null) return;
+            int row = visible[index];
 
             bool multi = OptionsSelection.MultiSelect;
             if (e.Button == MouseButtons.Left && multi && (Control.ModifierKeys & Keys.Shift) != 0)

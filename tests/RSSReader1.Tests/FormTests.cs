@@ -1,11 +1,15 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 using System.Data.SQLite;
 using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
+using System.Xml.Linq;
+using DevExpress.XtraGrid.Views.Base;
 using DevExpress.XtraGrid.Views.Grid;
+using DevExpress.XtraGrid.Views.Grid.ViewInfo;
 using RSSReader;
 using Xunit;
 
@@ -15,7 +19,7 @@ namespace RSSReader1.Tests
     /// The main window as the program starts it, in a folder holding rssDB.sl3, against a server of the
     /// test's own (the publisher's addresses are pointed at it); then its context menus, and the content pane
     /// (through the browser engine stand-in): a clicked act's text, also after a dialog has disabled the window,
-    /// and Font + and -.
+    /// and Font + and -; the grid's date headings.
     /// </summary>
     public class FormTests : IDisposable
     {
@@ -152,6 +156,37 @@ namespace RSSReader1.Tests
                 Assert.Equal("<small>" + act + "</small>", pane.DocumentText);
                 Call(form, "buttonFontMinus_Click");
                 Assert.Equal("<small>" + act + "</small>", pane.DocumentText);
+                form.Close();
+            }
+        }
+    
+
+        [Fact]
+        public void ActsStandUnderTheProgramsDateHeadingsButInTheBasketAndTheLayoutKeepsEachFieldOnce()
+        {
+            string acts = Acts.Replace("2026-12-12T09:30:00", DateTime.Now.ToString("s")).Replace("2026-12-05T10:00:00", DateTime.Now.AddMonths(-2).ToString("s"));
+            using (TestServer server = Publisher(acts))
+            using (RSSReader.RSSReader1 form = Open(server))
+            {
+                GridView grid = Field<GridView>(form, "dxGridViewNews");
+                List<string> headings = new List<string>();
+                grid.CustomDrawGroupRow += (sender, e) => headings.Add(((GridGroupRowInfo)e.Info).GroupText + " " + e.Appearance.ForeColor.Name);
+                Call(form, "btnCart_Click");
+                Call(form, "treeNews_NodeMouseClick", null, new TreeNodeMouseClickEventArgs(Field<TreeView>(form, "treeNews").Nodes[0], MouseButtons.Left, 1, 0, 0));
+                grid.GridControl.Refresh();
+                Assert.Equal(new[] { "Сегодня DarkRed", "Ранее " + grid.GridControl.ForeColor.Name }, headings);
+                Assert.Equal(new[] { "О налогах", "О взносах" }, new[] { grid.GetRowCellValue(0, "Title"), grid.GetRowCellValue(1, "Title") });
+
+                DB.PutNewsIntoBasket(new SQLiteDatabase(Path.Combine(_folder, "rssDB.sl3")), Convert.ToInt32(grid.GetRowCellValue(1, "ID")));
+                Call(form, "btnCart_Click");
+                headings.Clear();
+                grid.GridControl.Refresh();
+                Assert.Empty(headings);
+                Assert.Equal("О взносах", grid.GetRowCellValue(0, "Title"));
+
+                Call(form, "dxGridViewNews_ColumnWidthChanged", grid, new ColumnEventArgs(grid.Columns["Title"]));
+                List<string> fields = XDocument.Load(Path.Combine(_folder, "gridLayout.xml")).Root.Elements().Select(c => (string)c.Attribute("FieldName")).ToList();
+                Assert.Equal(fields.Distinct(), fields);
                 form.Close();
             }
         }

@@ -19,7 +19,6 @@ namespace RSSReader
             FormBorderStyle = FormBorderStyle.None;
             StartPosition = FormStartPosition.CenterScreen;
             ShowInTaskbar = false;
-            TopMost = true;
             BackColor = Color.White;
             Size = new Size(320, 60);
         }

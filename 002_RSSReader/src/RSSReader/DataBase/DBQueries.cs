@@ -91,12 +91,13 @@ namespace RSSReader
         }
 
         /// <summary>
-        /// The acts whose title or text hold the phrase, in any letter case (lower is DataBase.LowerFunction).
+        /// The acts whose title or text (the description without its markup) hold the phrase, in any letter case
+        /// (lower and plaintext are DataBase.LowerFunction and DataBase.PlainTextFunction).
         /// </summary>
         public static DataView FindByPhrase(SQLiteDatabase db, string phrase)
         {
             return Select(db, "WHERE GroupID <> @p0 AND IsRemoved = 0 AND (lower(Title) LIKE '%' || lower(@p1) || '%'"
-                + " OR lower(Description) LIKE '%' || lower(@p1) || '%')", EditorsGroup, phrase);
+                + " OR lower(plaintext(Description)) LIKE '%' || lower(@p1) || '%')", EditorsGroup, phrase);
         }
 
         public static void PutNewsIntoBasket(SQLiteDatabase db, int id)

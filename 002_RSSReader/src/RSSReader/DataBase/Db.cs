@@ -1,5 +1,7 @@
 using System;
 using System.Data.SQLite;
+using System.Net;
+using System.Text.RegularExpressions;
 
 namespace RSSReader.DataBase
 {
@@ -25,6 +27,19 @@ namespace RSSReader.DataBase
                 return null;
             }
             return ((String) args[0]).ToUpper ();
+        }
+    }
+    /// <summary>The text of HTML without its markup: its tags (whose quoted values may hold angle brackets) and entities.</summary>
+    [SQLiteFunction (Name = "plaintext", Arguments = 1, FuncType = FunctionType.Scalar)]
+    public class PlainTextFunction : SQLiteFunction
+    {
+        public override Object Invoke (Object[] args)
+        {
+            if (args.Length == 0 || args[0] == null) 
+            {
+                return null;
+            }
+            return WebUtility.HtmlDecode (Regex.Replace ((String) args[0], "<(\"[^\"]*\"|'[^']*'|[^'\">])*>", " "));
         }
     }
 
