@@ -62,7 +62,7 @@ namespace RSSReader1.Tests
             {
                 Act(1, 1, "О налоге на добавленную стоимость", "Ставка НДС", 2),
                 Act(2, 1, "О бухгалтерском учете", "Учет ведется в рублях", 0),
-                Act(3, 2, "О порядке ведения книги покупок", "Формы <img src=\"<pathToCurDir>\\comment-line.png\" alt=\"\">книги &quot;Покупки&quot;", 1),
+                Act(3, 2, "О порядке ведения книги покупок", "Формы&nbsp<img src=\"<pathToCurDir>\\comment-line.png\" alt=\"\">книги &quot;Покупки&quot;", 1),
             }, new[] { Message(10, "Новая версия") }, ref newMessages, ref lastId);
             return lastId;
         }
@@ -167,6 +167,7 @@ namespace RSSReader1.Tests
             Assert.Single(DB.FindByPhrase(_db, "книги \"покупки").Cast<DataRowView>());
             Assert.Empty(DB.FindByPhrase(_db, "P>Учет"));
             Assert.Empty(DB.FindByPhrase(_db, "comment-line"));
+            Assert.Empty(DB.FindByPhrase(_db, "nbsp"));
             Assert.Empty(DB.FindByPhrase(_db, "Новая версия"));
             Assert.Empty(DB.FindByPhrase(_db, "акциз"));
 

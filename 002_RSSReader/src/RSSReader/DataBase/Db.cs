@@ -29,7 +29,7 @@ namespace RSSReader.DataBase
             return ((String) args[0]).ToUpper ();
         }
     }
-    /// <summary>The text of HTML without its markup: its tags (whose quoted values may hold angle brackets) and entities.</summary>
+    /// <summary>The text of HTML without its markup: no tags (whose quoted values may hold angle brackets), entities decoded.</summary>
     [SQLiteFunction (Name = "plaintext", Arguments = 1, FuncType = FunctionType.Scalar)]
     public class PlainTextFunction : SQLiteFunction
     {
@@ -39,7 +39,8 @@ namespace RSSReader.DataBase
             {
                 return null;
             }
-            return WebUtility.HtmlDecode (Regex.Replace ((String) args[0], "<(\"[^\"]*\"|'[^']*'|[^'\">])*>", " "));
+            return Regex.Replace ((String) args[0], "<(\"[^\"]*\"|'[^']*'|[^'\">])*>|&#?\\w+;?",
+                m => m.Value.StartsWith ("<") ? " " : WebUtility.HtmlDecode (m.Value.TrimEnd (';') + ";"));
         }
     }
 
