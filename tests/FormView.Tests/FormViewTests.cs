@@ -100,6 +100,18 @@ namespace FormView.Tests
             Assert.False(items.Nodes[0].Nodes[1].NodeFont.Bold);
         }
 
+        // the start disposes the window before Environment.Exit: an icon left to the finalizer hangs the exit
+        [Fact]
+        public void DisposingTheWindowDisposesItsTrayIcon()
+        {
+            RSSReader.GUI.FormView window = (RSSReader.GUI.FormView)Activator.CreateInstance(typeof(RSSReader.GUI.FormView), true);
+            Reader.NewItem -= window.RSSReader_NewItem;
+            bool disposed = false;
+            ((NotifyIcon)typeof(RSSReader.GUI.FormView).GetField("NotificationIcon", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(window)).Disposed += (s, e) => disposed = true;
+            window.Dispose();
+            Assert.True(disposed);
+        }
+
         private class Window : Form, RSSReader.IView
         {
             public void ShowView()

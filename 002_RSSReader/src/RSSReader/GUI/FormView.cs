@@ -392,6 +392,7 @@ namespace RSSReader.GUI
         {
             if (disposing && components != null)
             {
+                NotificationIcon.Dispose(); // Mono's NotifyIcon(IContainer) does not add itself to components
                 components.Dispose();
             }
             base.Dispose(disposing);
@@ -420,7 +421,9 @@ namespace RSSReader.GUI
 
         private void NotificationIcon_MouseDoubleClick(object sender, MouseEventArgs e)
         {
+            this.Resize -= new System.EventHandler(this.FormView_Resize); // Mono raises Resize, still minimised, inside Show()
             this.Show();
+            this.Resize += new System.EventHandler(this.FormView_Resize);
             this.WindowState = FormWindowState.Normal;
         }
 
