@@ -468,7 +468,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             {
                 foreach (DataColumn column in view.Table.Columns)
                 {
-                    if (Columns[column.ColumnName] == null) Columns.AddField(column.ColumnName);
+                    Columns.AddField(column.ColumnName);
                 }
             }
             _unbound.Clear();
