@@ -5,7 +5,8 @@
 // the mouse and the keys, and writes and reads its column widths in an XML file. Rows are grouped by the column of
 // GroupIndex 0 and up: data rows keep handles 0 and up, in group order (CustomColumnGroup) and then sort order; the
 // row of each group (handles -1, -2, ...) shows the text that CustomColumnDisplayText and CustomDrawGroupRow give it,
-// and the groups' data rows are shown once ExpandAllGroups is called.
+// and the groups' data rows are shown once ExpandAllGroups is called. After a refill the first row shown (a group's
+// row when grouped) is focused and selected; a left click on a group's row focuses and selects it alone.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -494,10 +495,26 @@ namespace DevExpress.XtraGrid.Views.Grid
                 order = sortColumn.SortOrder == ColumnSortOrder.Descending ? order.ThenByDescending(key, comparer) : order.ThenBy(key, comparer);
             }
             _rows = rows = order.Select(i => rows[i]).ToList();
+            _visible = null;
             _selected.Clear();
-            _focused = _anchor = rows.Count > 0 ? 0 : InvalidRowHandle;
-            if (rows.Count > 0) _selected.Add(0); // the focused row is the selected one
+            _focused = _anchor = InvalidRowHandle;
+            if (rows.Count > 0) SelectAlone(VisibleRows()[0]); // the first row shown: a group's row when grouped
             TopRowIndex = _top;
+        }
+
+        /// <summary>Focuses a row and selects it alone; from a group's row, the keys go on at its first data row.</summary>
+        private void SelectAlone(int rowHandle)
+        {
+            _focused = rowHandle;
+            _anchor = rowHandle >= 0 ? rowHandle : FirstRowOf(rowHandle);
+            _selected.Clear();
+            _selected.Add(rowHandle);
+            Invalidate();
+        }
+
+        private int FirstRowOf(int groupRowHandle)
+        {
+            return VisibleRows().SkipWhile(r => r != groupRowHandle).FirstOrDefault(r => r >= 0);
         }
 
         private static int CompareValues(object a, object b)
@@ -640,6 +657,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (row < 0)
                 {
                     PaintGroupRow(g, row, new Rectangle(0, y, width, rowHeight), format);
+                    if (row == _focused && GridControl.Focused) ControlPaint.DrawFocusRectangle(g, new Rectangle(0, y, width, rowHeight - 1));
                     continue;
                 }
                 var appearance = new AppearanceObject { Font = font, ForeColor = GridControl.ForeColor };
@@ -718,8 +736,13 @@ namespace DevExpress.XtraGrid.Views.Grid
             List<int> visible = VisibleRows();
             int index = _top + (e.Y - rowHeight) / rowHeight;
             GridColumn column = ColumnAt(e.X);
-            if (index >= visible.Count || visible[index] < 0 || column == null) return;
+            if (index >= visible.Count || column == null) return;
             int row = visible[index];
+            if (row < 0)
+            {
+                if (e.Button == MouseButtons.Left) SelectAlone(row);
+                return;
+            }
 
             bool multi = OptionsSelection.MultiSelect;
             if (e.Button == MouseButtons.Left && multi && (Control.ModifierKeys & Keys.Shift) != 0)
@@ -801,13 +824,14 @@ namespace DevExpress.XtraGrid.Views.Grid
         internal void KeyDown(KeyEventArgs e)
         {
             if (_rows.Count == 0) return;
-            int to;
+            int to, from = _focused < 0 ? _anchor : _focused;
+            if (_focused < 0 && (e.KeyCode == Keys.Down || e.KeyCode == Keys.PageDown)) from--; // a group's row stands before its first data row
             switch (e.KeyCode)
             {
-                case Keys.Up: to = _focused - 1; break;
-                case Keys.Down: to = _focused + 1; break;
-                case Keys.PageUp: to = _focused - VisibleRowCount; break;
-                case Keys.PageDown: to = _focused + VisibleRowCount; break;
+                case Keys.Up: to = from - 1; break;
+                case Keys.Down: to = from + 1; break;
+                case Keys.PageUp: to = from - VisibleRowCount; break;
+                case Keys.PageDown: to = from + VisibleRowCount; break;
                 case Keys.Home: to = 0; break;
                 case Keys.End: to = _rows.Count - 1; break;
                 default: return;

@@ -60,7 +60,7 @@ namespace RSSReader1.Tests
             int newMessages = 0, lastId = 0;
             Add(new[]
             {
-                Act(1, 1, "О налоге на добавленную стоимость", "Ставка НДС", 2),
+                Act(1, 1, "О налоге на добавленную стоимость", "Ставка&nbsp;НДС", 2),
                 Act(2, 1, "О бухгалтерском учете", "Учет ведется в рублях", 0),
                 Act(3, 2, "О порядке ведения книги покупок", "Формы&nbsp<img src=\"<pathToCurDir>\\comment-line.png\" alt=\"\">книги &quot;Покупки&quot;", 1),
             }, new[] { Message(10, "Новая версия") }, ref newMessages, ref lastId);
@@ -165,6 +165,7 @@ namespace RSSReader1.Tests
             Assert.Equal(new[] { "О бухгалтерском учете" },
                 DB.FindByPhrase(_db, "БУХГАЛТЕРСКОМ").Cast<DataRowView>().Select(r => (string)r["Title"]));
             Assert.Single(DB.FindByPhrase(_db, "книги \"покупки").Cast<DataRowView>());
+            Assert.Single(DB.FindByPhrase(_db, "ставка ндс").Cast<DataRowView>());
             Assert.Empty(DB.FindByPhrase(_db, "P>Учет"));
             Assert.Empty(DB.FindByPhrase(_db, "comment-line"));
             Assert.Empty(DB.FindByPhrase(_db, "nbsp"));

@@ -177,6 +177,11 @@ namespace RSSReader1.Tests
                 Assert.Equal(new[] { "Сегодня DarkRed", "Ранее " + grid.GridControl.ForeColor.Name }, headings);
                 Assert.Equal(new[] { "О налогах", "О взносах" }, new[] { grid.GetRowCellValue(0, "Title"), grid.GetRowCellValue(1, "Title") });
 
+                grid.FocusedRowHandle = 1; // a click on the second act's star, the list at its top
+                Call(form, "dxGridViewNews_RowCellClick", grid, new RowCellClickEventArgs(new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0), 1, grid.Columns["ColFavourite"]));
+                Assert.Equal(new[] { 1 }, grid.GetSelectedRows());
+                Assert.True((bool)grid.GetRowCellValue(1, "IsFavourite"));
+
                 DB.PutNewsIntoBasket(new SQLiteDatabase(Path.Combine(_folder, "rssDB.sl3")), Convert.ToInt32(grid.GetRowCellValue(1, "ID")));
                 Call(form, "btnCart_Click");
                 headings.Clear();

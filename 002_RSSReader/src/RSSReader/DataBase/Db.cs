@@ -40,7 +40,7 @@ namespace RSSReader.DataBase
                 return null;
             }
             return Regex.Replace ((String) args[0], "<(\"[^\"]*\"|'[^']*'|[^'\">])*>|&#?\\w+;?",
-                m => m.Value.StartsWith ("<") ? " " : WebUtility.HtmlDecode (m.Value.TrimEnd (';') + ";"));
+                m => m.Value.StartsWith ("<") ? " " : WebUtility.HtmlDecode (m.Value.TrimEnd (';') + ";").Replace ('\u00a0', ' '));
         }
     }
 
