@@ -276,9 +276,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             set
             {
                 if (_rows.Count == 0) return;
-                _focused = _anchor = Math.Max(0, Math.Min(value, _rows.Count - 1));
-                _selected.Clear();
-                _selected.Add(_focused);
+                SelectAlone(Math.Max(0, Math.Min(value, _rows.Count - 1)));
                 MakeVisible(_focused);
             }
         }
