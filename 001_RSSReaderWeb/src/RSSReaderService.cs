@@ -23,8 +23,9 @@ namespace RSSReader.Web
                 throw new ArgumentException("The feed address must be an absolute http or https URI.", "uri");
             }
 
-            XmlReader xmlReader = XmlReader.Create(feedUri.AbsoluteUri);
-            SyndicationFeed syndicationFeed = SyndicationFeed.Load(xmlReader);
+            SyndicationFeed syndicationFeed;
+            using (XmlReader xmlReader = XmlReader.Create(feedUri.AbsoluteUri))
+                syndicationFeed = SyndicationFeed.Load(xmlReader);
             var rssItems = from p in syndicationFeed.Items
                            select new RSSItem
                            {
