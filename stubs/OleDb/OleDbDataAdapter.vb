@@ -13,20 +13,20 @@ Namespace System.Data.OleDb
         End Sub
 
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
-            Using adapter As SQLiteDataAdapter = HandOn()
+            Using adapter As SQLiteDataAdapter = HandOn(), command As SQLiteCommand = adapter.SelectCommand
                 Return adapter.Fill(dataSet, srcTable)
             End Using
         End Function
 
         Public Function Fill(ByVal dataTable As DataTable) As Integer
-            Using adapter As SQLiteDataAdapter = HandOn()
+            Using adapter As SQLiteDataAdapter = HandOn(), command As SQLiteCommand = adapter.SelectCommand
                 Return adapter.Fill(dataTable)
             End Using
         End Function
 
         ' Writes the table's added, changed and deleted rows with the insert, update and delete commands.
         Public Function Update(ByVal dataTable As DataTable) As Integer
-            Using adapter As SQLiteDataAdapter = HandOn()
+            Using adapter As SQLiteDataAdapter = HandOn(), command As SQLiteCommand = adapter.SelectCommand
                 Return adapter.Update(dataTable)
             End Using
         End Function

@@ -7,12 +7,15 @@ Public Class AppTests
         "<item><title>Second</title><link>{base}plain.html</link><id>2</id><description>Second description</description></item>" &
         "<item><title>Third</title><link>file:///etc/hosts</link><id>3</id><description>Third description</description></item>" &
         "</channel></rss>"
+    ' Items with no id or link element, the second with no description either.
+    Private Const PlainFeed As String = "<?xml version=""1.0"" encoding=""utf-8""?><rss version=""2.0""><channel><title>Site</title>" &
+        "<item><title>First</title><description>First description</description></item><item><title>Second</title></item></channel></rss>"
     Private Const CommentPage As String = "<html><script>var a=""x""+thepostid;document.getElementById(""talk1"").href = " &
         """{base}comments/""+theboard+""/""+thepostid+"".html"";reply_setHidden('bbs','123')</script></html>"
 
     Private Shared Function NewServer() As PageServer
         Return New PageServer(New Dictionary(Of String, String) From {
-            {"feed.xml", Feed}, {"p1.html", CommentPage}, {"plain.html", "<html><body>no script</body></html>"}})
+            {"feed.xml", Feed}, {"plain.xml", PlainFeed}, {"p1.html", CommentPage}, {"plain.html", "<html><body>no script</body></html>"}})
     End Function
 
     ' Starts Form1 on a database holding one feed at url and double-clicks that feed.
@@ -56,7 +59,7 @@ Public Class AppTests
         form.txtWn.Text = "C"
         form.typeId1.SelectedIndex = 1
         Assert.Equal("互联网", form.typeId2.Text)
-        form.btnUpdate.PerformClick()
+        Assert.Equal(0, ConnectionsLeftOpen(AddressOf form.btnUpdate.PerformClick))
         Dim row As DataRow = Database.Rows().Rows.Cast(Of DataRow).Single()
         Assert.Equal("http://c.example/rss.xml", row("URL"))
         Assert.Equal("C", row("WebName"))
@@ -76,6 +79,20 @@ Public Class AppTests
         form.RssDataDataSet.rssData(1).Delete()
         form.Button1.PerformClick()
         Assert.Equal({"A2"}, Database.Rows().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("WebName"))))
+    End Sub
+
+    <Fact>
+    Public Sub EditRssSavesRowStillBeingTyped()
+        Database.Create(New String() {"http://a.example/", "A", "新闻-国内"})
+        Dim form As editRss = Shown(Of editRss)()
+        ' Types an address into the grid's row for new records and saves without leaving that row.
+        Dim grid As DataGridView = form.DataGridView1
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(0)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "http://b.example/"
+        grid.EndEdit()
+        form.Button1.PerformClick()
+        Assert.Contains("http://b.example/", Database.Rows().Rows.Cast(Of DataRow).Select(Function(r) r("URL").ToString()))
     End Sub
 
     <Fact>
@@ -109,6 +126,13 @@ Public Class AppTests
             Assert.Equal("Site", form.ToolStripTextBox1.Text)
             Assert.True(form.ToolStripTextBox1.Bounds.Width > 0)
             form.Close()
+            Dim messages As New List(Of String)
+            form = OpenFeed(server.BaseUrl & "plain.xml", messages)
+            Assert.Empty(messages)
+            Assert.Equal(DataGridViewAutoSizeColumnMode.Fill, form.DataGridView1.Columns("title").AutoSizeMode)
+            Assert.False(form.DataGridView1.Columns("description").Visible)
+            Assert.Equal("Site", form.ToolStripTextBox1.Text)
+            form.Close()
         End Using
     End Sub
 
@@ -128,6 +152,10 @@ Public Class AppTests
             ClickItem(form, 1)
             Assert.Equal("Second description", form.RichTextBox1.Text)
             Assert.True(form.LinkLabel1.Visible And form.LinkLabel2.Visible)
+            form.Close()
+            form = OpenFeed(server.BaseUrl & "plain.xml")
+            ClickItem(form, 1)
+            Assert.Equal("", form.RichTextBox1.Text)
             form.Close()
         End Using
     End Sub

@@ -99,6 +99,20 @@ Public Module Ui
         Return texts
     End Function
 
+    ' Runs the action and returns how many SQLite connections it opened and left open.
+    Public Function ConnectionsLeftOpen(ByVal action As Action) As Integer
+        Dim open As New HashSet(Of Object)
+        Dim count As SQLiteConnectionEventHandler =
+            Sub(sender As Object, e As ConnectionEventArgs)
+                If e.EventType = SQLiteConnectionEventType.Opened Then open.Add(sender)
+                If e.EventType = SQLiteConnectionEventType.Closed Then open.Remove(sender)
+            End Sub
+        AddHandler SQLiteConnection.Changed, count
+        action()
+        RemoveHandler SQLiteConnection.Changed, count
+        Return open.Count
+    End Function
+
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
     End Function

@@ -110,13 +110,14 @@ Public Class Form1
             Next
             ''progressbar
             Me.ProgressBar1.Visible = False
-            ' The grid is bound before the columns are looked up. If a column is missing, the grid
-            ' still shows the feed and the error message appears.
+            ' The grid is bound before the columns are looked up. A feed whose items have no link, id or
+            ' description element has no such column; if the title column is missing, the grid still
+            ' shows the feed and the error message appears.
             DataGridView1.DataSource = ds_Rss_Html.Tables("item")
             Me.DataGridView1.ColumnHeadersVisible = False
-            Me.DataGridView1.Columns("link").Visible = False
-            Me.DataGridView1.Columns("id").Visible = False
-            Me.DataGridView1.Columns("description").Visible = False
+            If Me.DataGridView1.Columns.Contains("link") Then Me.DataGridView1.Columns("link").Visible = False
+            If Me.DataGridView1.Columns.Contains("id") Then Me.DataGridView1.Columns("id").Visible = False
+            If Me.DataGridView1.Columns.Contains("description") Then Me.DataGridView1.Columns("description").Visible = False
             Me.DataGridView1.Columns("title").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             Me.ToolStripTextBox1.Text = WebName
         Catch ex As Exception
@@ -139,9 +140,9 @@ Public Class Form1
         Me.DataGridView1.ReadOnly = True
         Dim row As Integer = DataGridView1.CurrentRow.Index
         '获取描述内容
-        RichTextBox1.Text = DataGridView1.Rows(row).Cells("description").Value
+        RichTextBox1.Text = If(DataGridView1.Columns.Contains("description"), Convert.ToString(DataGridView1.Rows(row).Cells("description").Value), "")
         '获取URL
-        u = DataGridView1.Rows(row).Cells("link").Value
+        u = If(DataGridView1.Columns.Contains("link"), Convert.ToString(DataGridView1.Rows(row).Cells("link").Value), "")
     End Sub
 
     Private Function IsWebUrl(ByVal s As String) As Boolean

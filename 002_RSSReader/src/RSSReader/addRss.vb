@@ -7,9 +7,13 @@ Public Class addRss
         myConnectFavorite.Open()
         Dim myDataAdapterRssName As OleDb.OleDbDataAdapter
         Dim myDataSetRssName As New DataSet
-        myDataAdapterRssName = New OleDb.OleDbDataAdapter _
-            ("SELECT * FROM rssData", myConnectFavorite)
-        myDataAdapterRssName.Fill(myDataSetRssName, "rssData")
+        Try
+            myDataAdapterRssName = New OleDb.OleDbDataAdapter _
+                ("SELECT * FROM rssData", myConnectFavorite)
+            myDataAdapterRssName.Fill(myDataSetRssName, "rssData")
+        Finally
+            myConnectFavorite.Close()
+        End Try
         Me.DataGridView1.DataSource = myDataSetRssName
         Me.DataGridView1.DataMember = "rssData"
     End Sub
@@ -25,12 +29,16 @@ Public Class addRss
         myConnectFavorite.Open()
         Dim myDataAdapterTypeName, myDataAdapterNextType As OleDb.OleDbDataAdapter
         Dim myDataSetType As New DataSet
-        myDataAdapterTypeName = New OleDb.OleDbDataAdapter _
-           ("SELECT * FROM TypeName", myConnectFavorite)
-        myDataAdapterTypeName.Fill(myDataSetType, "TypeName")
-        myDataAdapterNextType = New OleDb.OleDbDataAdapter _
-           ("SELECT * FROM NextType", myConnectFavorite)
-        myDataAdapterNextType.Fill(myDataSetType, "NextType")
+        Try
+            myDataAdapterTypeName = New OleDb.OleDbDataAdapter _
+               ("SELECT * FROM TypeName", myConnectFavorite)
+            myDataAdapterTypeName.Fill(myDataSetType, "TypeName")
+            myDataAdapterNextType = New OleDb.OleDbDataAdapter _
+               ("SELECT * FROM NextType", myConnectFavorite)
+            myDataAdapterNextType.Fill(myDataSetType, "NextType")
+        Finally
+            myConnectFavorite.Close()
+        End Try
         Dim Relationcolumn As System.Data.DataColumn = myDataSetType.Tables("TypeName").Columns("ID")
         Dim Relationcolumn2 As System.Data.DataColumn = myDataSetType.Tables("NextType").Columns("TypeId")
         ' The name relation_id must match the data member of typeId2's list.
@@ -67,7 +75,11 @@ Public Class addRss
         ' The type is set explicitly because AddWithValue would infer DBTimeStamp for a Date.
         myCommandFavorite.Parameters.Add("@AddDate", OleDbType.Date).Value = AddDate
         myCommandFavorite.Parameters.AddWithValue("@TypeId", WebTypeId)
-        myCommandFavorite.ExecuteNonQuery()
+        Try
+            myCommandFavorite.ExecuteNonQuery()
+        Finally
+            myConnectWriteToAccess.Close()
+        End Try
         txtUrl.Text = ""
         txtWn.Text = ""
         ' Refills the grid data and rebuilds both combo lists, and ClearBeforeFill keeps rows from

@@ -12,7 +12,9 @@ Public Class editRss
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' Saves every added, changed or deleted grid row to the database.
+        ' Ends the edit of the row still being edited (not the grid's empty row for new records), then saves
+        ' every added, changed or deleted grid row to the database.
+        If Me.DataGridView1.CurrentCellAddress.Y <> Me.DataGridView1.NewRowIndex Then Me.RssDataBindingSource.EndEdit()
         Me.RssDataTableAdapter.Update(Me.RssDataDataSet.rssData)
         Me.Close()
     End Sub
