@@ -171,6 +171,7 @@ namespace RSSReader1.Tests
             Assert.Empty(DB.FindByPhrase(_db, "nbsp"));
             Assert.Empty(DB.FindByPhrase(_db, "Новая версия"));
             Assert.Empty(DB.FindByPhrase(_db, "акциз"));
+            Assert.Equal(1L, _db.ExecuteScalar("SELECT lower(NULL) IS NULL AND upper(NULL) IS NULL AND lower(12) = '12' AND upper(1.5) = '1.5'"));
 
             DB.PutNewsIntoBasket(_db, IdOf("О налоге на добавленную стоимость"));
             Assert.Empty(DB.FindByPhrase(_db, "НДС"));

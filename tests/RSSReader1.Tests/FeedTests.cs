@@ -17,7 +17,7 @@ namespace RSSReader1.Tests
 <description>&lt;p&gt;Текст закона&lt;/p&gt;</description><ifcommentyes>1</ifcommentyes><ID>1001</ID><link>http://l/1</link><pubDate>2026-12-12T09:30:00</pubDate></item>
 <item><docID>Письма министерств</docID><FULLNAME>О взносах</FULLNAME><ministryName>Министерства финансов РФ</ministryName>
 <number>03-04</number><otchisla>05.12.2026</otchisla><DOCSAUTHOR>Директор</DOCSAUTHOR><fulltext>Комментарий эксперта</fulltext><COMMAUTHOR>Эксперт</COMMAUTHOR>
-<description>Письмо</description><ifcommentyes>1</ifcommentyes><ID>1002</ID><link>http://l/2</link><pubDate>2026-12-05T10:00:00</pubDate></item>
+<description>Письмо</description><ifcommentyes>1</ifcommentyes><ID>1002</ID><link>http://l/2</link></item>
 <item><docID>Неизвестная группа</docID><FULLNAME>x</FULLNAME><ministryName>x</ministryName><number>1</number><otchisla>x</otchisla><DOCSAUTHOR>x</DOCSAUTHOR>
 <fulltext></fulltext><COMMAUTHOR></COMMAUTHOR><description>x</description><ifcommentyes></ifcommentyes><ID>1003</ID><link></link><pubDate>2026-12-05T10:00:00</pubDate></item>
 </channel></rss>";
@@ -25,7 +25,8 @@ namespace RSSReader1.Tests
         private const string Messages = @"<rss version=""2.0""><channel><title>t</title>
 <item><ID>501</ID><title>Новая версия</title><fulltext>Полный</fulltext><announce>Анонс</announce>
 <description>Строка 'один'
-строка два</description><fromdate>2026-12-18T08:00:00</fromdate></item></channel></rss>";
+строка два</description><fromdate>2026-12-18T08:00:00</fromdate></item>
+<item><title>Без номера</title><description>x</description></item></channel></rss>";
 
         private static string Raised(RssTimeout reader)
         {
@@ -61,9 +62,11 @@ namespace RSSReader1.Tests
                 RssFeedItem letter = reader.FeedItems[1];
                 Assert.Equal(4, letter.DocumentGroup);
                 Assert.Contains("Комментарий эксперта", letter.Description);
+                Assert.True(DateTime.Now - letter.PublishDate < TimeSpan.FromMinutes(1));
                 Assert.DoesNotContain("buyLink", letter.Description);
 
-                RssEditorsMessage message = reader.EditorMessages.Single();
+                Assert.Equal(new[] { 501, -1 }, reader.EditorMessages.Select(m => m.Id));
+                RssEditorsMessage message = reader.EditorMessages[0];
                 Assert.Equal(501, message.Id);
                 Assert.Equal("Новая версия", message.Title);
                 Assert.Equal("Сообщение от редакции от 18.12.2026", message.Type);

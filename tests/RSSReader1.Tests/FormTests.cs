@@ -174,6 +174,7 @@ namespace RSSReader1.Tests
                 Call(form, "btnCart_Click");
                 Call(form, "treeNews_NodeMouseClick", null, new TreeNodeMouseClickEventArgs(Field<TreeView>(form, "treeNews").Nodes[0], MouseButtons.Left, 1, 0, 0));
                 grid.GridControl.Refresh();
+                Assert.Single(((Delegate)typeof(GridView).GetField("CustomColumnGroup", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(grid)).GetInvocationList());
                 Assert.Equal(new[] { "Сегодня DarkRed", "Ранее " + grid.GridControl.ForeColor.Name }, headings);
                 Assert.Equal(new[] { "О налогах", "О взносах" }, new[] { grid.GetRowCellValue(0, "Title"), grid.GetRowCellValue(1, "Title") });
 

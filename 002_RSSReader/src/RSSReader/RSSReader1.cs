@@ -70,6 +70,7 @@ namespace RSSReader
         private bool _alreadyCleared;
 
         private bool _formWasLoaded = false;
+        private bool _groupingHandlersAdded;
         private bool _scroll;
         private HTMLWindowEvents2_Event _ievents3;
 
@@ -102,7 +103,10 @@ namespace RSSReader
                 {
                     if (dxGridViewNews.IsRowSelected(e.RowHandle))
                     {
-                        e.Graphics.FillRectangle(new SolidBrush(_treeSelectedColor), e.Bounds.Left - 2, e.Bounds.Top - 2, e.Bounds.Width + 4, e.Bounds.Height + 4);
+                        using (SolidBrush brush = new SolidBrush(_treeSelectedColor))
+                        {
+                            e.Graphics.FillRectangle(brush, e.Bounds.Left - 2, e.Bounds.Top - 2, e.Bounds.Width + 4, e.Bounds.Height + 4);
+                        }
                     }
 
                     Rectangle r = new Rectangle(e.Bounds.Left, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height);
@@ -144,8 +148,10 @@ namespace RSSReader
                 var bounds = new Rectangle(e.Bounds.Left + 5,
                     e.Bounds.Top + 5, e.Bounds.Width-5,
                     e.Bounds.Height-5);
-                Font f = new Font(dxGridNews.Font, FontStyle.Bold);
-                e.Graphics.DrawString(msg, f, Brushes.Black, bounds);
+                using (Font f = new Font(dxGridNews.Font, FontStyle.Bold))
+                {
+                    e.Graphics.DrawString(msg, f, Brushes.Black, bounds);
+                }
                 
             };
 
@@ -493,18 +499,21 @@ namespace RSSReader
 
                 if (_nowMode != NewsType.Removed)
                 {
-                    GridColumn unbound = dxGridViewNews.Columns.AddField("ColReceived");
+                    GridColumn unbound = dxGridViewNews.Columns.ColumnByFieldName("ColReceived") ?? dxGridViewNews.Columns.AddField("ColReceived");
                     unbound.UnboundType = DevExpress.Data.UnboundColumnType.Integer;
                     unbound.SortMode = ColumnSortMode.Custom;
                     unbound.GroupIndex = 0;
 
-                    dxGridViewNews.CustomUnboundColumnData += delegate(object sender, CustomColumnDataEventArgs e)
+                    if (!_groupingHandlersAdded)
                     {
-                        if (e.Column.FieldName == "ColReceived")
+                        dxGridViewNews.CustomUnboundColumnData += delegate(object sender, CustomColumnDataEventArgs e)
                         {
-                            e.Value = Utils.IndexIntervalByValue(dxGridViewNews.GetRowCellValue(e.RowHandle, "Received"));
-                        }
-                    };
+                            if (e.Column.FieldName == "ColReceived")
+                            {
+                                e.Value = Utils.IndexIntervalByValue(dxGridViewNews.GetRowCellValue(e.RowHandle, "Received"));
+                            }
+                        };
+                    }
                     for (int i = 0; i < dxGridViewNews.RowCount; i++)
                     {
                         int val = Utils.IndexIntervalByValue(dxGridViewNews.GetRowCellValue(i, "Received"));
@@ -513,34 +522,38 @@ namespace RSSReader
 
                    
 
-                    dxGridViewNews.CustomColumnGroup += new CustomColumnSortEventHandler(delegate(object sender, CustomColumnSortEventArgs e)
+                    if (!_groupingHandlersAdded)
                     {
-                        if (e.Column.FieldName == "ColReceived")
+                        _groupingHandlersAdded = true;
+                        dxGridViewNews.CustomColumnGroup += new CustomColumnSortEventHandler(delegate(object sender, CustomColumnSortEventArgs e)
                         {
-                            e.Result = Utils.CompareTwoTimes(e.Value1, e.Value2);
-                            e.Handled = true;
-                        }
-                    });
+                            if (e.Column.FieldName == "ColReceived")
+                            {
+                                e.Result = Utils.CompareTwoTimes(e.Value1, e.Value2);
+                                e.Handled = true;
+                            }
+                        });
 
-                    dxGridViewNews.CustomDrawGroupRow += delegate(object sender, RowObjectCustomDrawEventArgs e)
-                    {
-                        var info = e.Info as GridGroupRowInfo;
-                        if (info == null) return;
-                        if (info.Column.FieldName == "ColReceived")
+                        dxGridViewNews.CustomDrawGroupRow += delegate(object sender, RowObjectCustomDrawEventArgs e)
                         {
-                          info.GroupText = Utils.IntervalByValue(dxGridViewNews.GetGroupRowValue(info.RowHandle)); 
-                        }
-                 };
-                    dxGridViewNews.CustomColumnDisplayText += delegate(object sender, CustomColumnDisplayTextEventArgs e)
-                    {
-                        if (e.Column.FieldName != "ColReceived") return;
+                            var info = e.Info as GridGroupRowInfo;
+                            if (info == null) return;
+                            if (info.Column.FieldName == "ColReceived")
+                            {
+                              info.GroupText = Utils.IntervalByValue(dxGridViewNews.GetGroupRowValue(info.RowHandle)); 
+                            }
+                     };
+                        dxGridViewNews.CustomColumnDisplayText += delegate(object sender, CustomColumnDisplayTextEventArgs e)
+                        {
+                            if (e.Column.FieldName != "ColReceived") return;
 
-                        int level = dxGridViewNews.GetRowLevel(e.RowHandle);
+                            int level = dxGridViewNews.GetRowLevel(e.RowHandle);
 
-                        if (level != e.Column.GroupIndex) return;
+                            if (level != e.Column.GroupIndex) return;
 
-                        e.DisplayText = Utils.IntervalByValue(e.Value); 
-                    };
+                            e.DisplayText = Utils.IntervalByValue(e.Value); 
+                        };
+                    }
                 }
                 else
                 {
@@ -1097,7 +1110,10 @@ namespace RSSReader
                 if (e.Node.IsSelected)
                 {
                     e.DrawDefault = false;
-                    e.Graphics.FillRectangle(new SolidBrush(_treeSelectedColor), treeNews.Left, e.Bounds.Top, treeNews.Width, e.Bounds.Height);
+                    using (SolidBrush brush = new SolidBrush(_treeSelectedColor))
+                    {
+                        e.Graphics.FillRectangle(brush, treeNews.Left, e.Bounds.Top, treeNews.Width, e.Bounds.Height);
+                    }
 
                     Font f = e.Node.NodeFont;
                     if (f == null) f = ((TreeView)sender).Font;

@@ -85,12 +85,12 @@ namespace RSSReader
 
                         RssFeedItem item = new RssFeedItem();
                         item.DocumentGroup = documentGroup;
-                        item.ChannelId = row["channel_Id"] != null ? Convert.ToInt32(row["channel_Id"]) : -1;
+                        item.ChannelId = row["channel_Id"] != DBNull.Value ? Convert.ToInt32(row["channel_Id"]) : -1;
                         item.Description = html;
                         item.Type = string.Format("{0} от {1} № {2}", typeName, otchisla, number);
-                        item.ItemId = row["ID"] != null ? Convert.ToInt32(row["ID"]) : -1;
+                        item.ItemId = row["ID"] != DBNull.Value ? Convert.ToInt32(row["ID"]) : -1;
                         item.Link = row["link"] != null ? Convert.ToString(row["link"]) : string.Empty;
-                        item.PublishDate = row["pubDate"] != null ? Convert.ToDateTime(row["pubDate"]) : DateTime.Now;
+                        item.PublishDate = row["pubDate"] != DBNull.Value ? Convert.ToDateTime(row["pubDate"]) : DateTime.Now;
                         item.Title = row["FULLNAME"] != null ? Convert.ToString(row["FULLNAME"]) : string.Empty;
                         _feedItems.Add(item);
                     }
@@ -122,7 +122,7 @@ namespace RSSReader
                             "Сообщение от редакции", fromDate.Day, fromDate.Month, fromDate.Year);
 
                         RssEditorsMessage message = new RssEditorsMessage();
-                        message.Id = row["ID"] != null ? Convert.ToInt32(row["ID"]) : -1;
+                        message.Id = row["ID"] != DBNull.Value ? Convert.ToInt32(row["ID"]) : -1;
                         message.Title = row["title"] != null ? Convert.ToString(row["title"]) : string.Empty;
                         message.Fulltext = row["fulltext"] != null ? Convert.ToString(row["fulltext"]) : string.Empty;
                         message.Announce = row["announce"] != null ? Convert.ToString(row["announce"]) : string.Empty;
@@ -260,7 +260,7 @@ namespace RSSReader
 
             return html.ToString()
                 .Replace("'", "''")
-                .Replace("href=\"/", "<a href=\"http://na.news-portal.example/");
+                .Replace("href=\"/", "href=\"http://na.news-portal.example/");
         }
 
         private void GetInfoByMinistryName(int docGroup, string ministryName, out string name, out string pathToImage)

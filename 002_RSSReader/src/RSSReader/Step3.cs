@@ -663,9 +663,9 @@ namespace RSSReader {
             // The yearly and monthly strings differ only in their ID and PRICE values, and any
             // period other than 1 takes the monthly one.
             if (this._period == 1) {
-                url = string.Format("http://www.order-portal.example/order.php?ID=54781&PRICE=5960&PHONE=" + Settings.Default.p5 + "&MAIL=" + Settings.Default.p3 + "&clientid=" + Settings.Default.p1, new object[0]);
+                url = string.Format("http://www.order-portal.example/order.php?ID=54781&PRICE=5960&PHONE=" + Uri.EscapeDataString(Settings.Default.p5) + "&MAIL=" + Uri.EscapeDataString(Settings.Default.p3) + "&clientid=" + Settings.Default.p1, new object[0]);
             } else {
-                url = string.Format("http://www.order-portal.example/order.php?ID=54779&PRICE=570&PHONE=" + Settings.Default.p5 + "&MAIL=" + Settings.Default.p3 + "&clientid=" + Settings.Default.p1, new object[0]);
+                url = string.Format("http://www.order-portal.example/order.php?ID=54779&PRICE=570&PHONE=" + Uri.EscapeDataString(Settings.Default.p5) + "&MAIL=" + Uri.EscapeDataString(Settings.Default.p3) + "&clientid=" + Settings.Default.p1, new object[0]);
             }
             // Process.Start with a URL hands it to the shell's default handler, and this handler
             // neither waits for nor checks the result.

@@ -1,5 +1,6 @@
 using System;
 using System.Data.SQLite;
+using System.Globalization;
 using System.Net;
 using System.Text.RegularExpressions;
 
@@ -10,11 +11,11 @@ namespace RSSReader.DataBase
     {
         public override Object Invoke (Object[] args)
         {
-            if (args.Length == 0 || args[0] == null) 
+            if (args.Length == 0 || args[0] == null || args[0] is DBNull) 
             {
                 return null;
             }
-            return ((String) args[0]).ToLower ();
+            return Convert.ToString (args[0], CultureInfo.InvariantCulture).ToLower ();
         }
     }
     [SQLiteFunction (Name = "upper", Arguments = 1, FuncType = FunctionType.Scalar)]
@@ -22,11 +23,11 @@ namespace RSSReader.DataBase
     {
         public override Object Invoke (Object[] args)
         {
-            if (args.Length == 0 || args[0] == null) 
+            if (args.Length == 0 || args[0] == null || args[0] is DBNull) 
             {
                 return null;
             }
-            return ((String) args[0]).ToUpper ();
+            return Convert.ToString (args[0], CultureInfo.InvariantCulture).ToUpper ();
         }
     }
     /// <summary>The text of HTML without its markup: no tags (whose quoted values may hold angle brackets), entities decoded.</summary>
@@ -35,11 +36,11 @@ namespace RSSReader.DataBase
     {
         public override Object Invoke (Object[] args)
         {
-            if (args.Length == 0 || args[0] == null) 
+            if (args.Length == 0 || args[0] == null || args[0] is DBNull) 
             {
                 return null;
             }
-            return Regex.Replace ((String) args[0], "<(\"[^\"]*\"|'[^']*'|[^'\">])*>|&#?\\w+;?",
+            return Regex.Replace (Convert.ToString (args[0], CultureInfo.InvariantCulture), "<(\"[^\"]*\"|'[^']*'|[^'\">])*>|&#?\\w+;?",
                 m => m.Value.StartsWith ("<") ? " " : WebUtility.HtmlDecode (m.Value.TrimEnd (';') + ";").Replace ('\u00a0', ' '));
         }
     }
