@@ -1,8 +1,10 @@
 using System;
+using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Threading;
 using System.Windows.Forms;
 using System.Xml.Linq;
 using RSSReader.GUI;
@@ -87,6 +89,90 @@ namespace FormView.Tests
         }
 
         [Fact]
+        public void AFeedWithNoItemsIsListedAndSelectingItThrowsNothing()
+        {
+            LoadFeed();
+            using (FeedServer server = new FeedServer(FeedServer.Rss()))
+                view.RSSFeed.Insert(0, Reader.getFeed(new Config(2, "Empty", server.Url, Path.Combine(dir, "2.xml"))));
+            Call("RefreshTreeView", false);
+            TreeView items = Field<TreeView>("Items");
+            items.SelectedNode = items.Nodes[0];
+            Call("Items_Click", items, null);
+            Assert.Equal(new[] { "Empty", "Test (2)" }, items.Nodes.Cast<TreeNode>().Select(n => n.Text));
+        }
+
+        // one feed that fails to load is skipped and the feeds after it still load, in both windows
+        [Fact]
+        public void AFeedThatFailsToLoadLeavesTheOthersLoading()
+        {
+            using (FeedServer server = new FeedServer(FeedServer.Rss("a")))
+            {
+                App.Config.Clear();
+                App.Config.Add(new Config(1, "Bad", server.Url.Replace("feed.xml", "missing.xml"), Path.Combine(dir, "1.xml")));
+                App.Config.Add(new Config(2, "Good", server.Url, Path.Combine(dir, "2.xml")));
+                foreach (Type type in new[] { typeof(RSSReader.FormView), typeof(RSSReader.GUI.FormView) })
+                    using (Form window = (Form)Activator.CreateInstance(type, true))
+                    {
+                        Reader.NewItem -= (Reader.NewItemHandler)Delegate.CreateDelegate(typeof(Reader.NewItemHandler), window, "RSSReader_NewItem");
+                        List<RSSObject> feeds = new List<RSSObject>();
+                        type.GetMethod("GetFeeds", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, new object[] { false, feeds });
+                        Assert.Equal(new[] { "Good" }, feeds.Select(f => f.title));
+                    }
+            }
+        }
+
+        // while the two-minute refresh downloads, the window still reads the feeds that its tree shows
+        [Fact]
+        public void TheRefreshLeavesTheShownFeedsInPlaceWhileItDownloads()
+        {
+            File.WriteAllText(Path.Combine(dir, "feed.xml"), FeedServer.Rss("a"));
+            using (RSSReader.GUI.FormView window = (RSSReader.GUI.FormView)Activator.CreateInstance(typeof(RSSReader.GUI.FormView), true))
+            {
+                App.Config.Clear();
+                App.Config.Add(new Config(1, "Feed", new Uri(Path.Combine(dir, "feed.xml")).AbsoluteUri, Path.Combine(dir, "1.xml")));
+                Reader.NewItem -= window.RSSReader_NewItem;
+                window.RSSFeed.Add(new RSSObject { title = "Shown", items = new List<RSSObject.item>() });
+                string shown = null;
+                Reader.NewItemHandler whileDownloading = (feed, count) => { shown = string.Join(",", window.RSSFeed.Select(f => f.title)); };
+                Reader.NewItem += whileDownloading;
+                new Thread(() => typeof(RSSReader.GUI.FormView).GetMethod("UpdateFeedsBackgroundWorker", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(window, null)) { IsBackground = true }.Start();
+                SpinWait.SpinUntil(() => shown != null, 10000);
+                Reader.NewItem -= whileDownloading;
+                Assert.Equal("Shown", shown);
+            }
+        }
+
+        [Fact]
+        public void AnAddedFeedThatDoesNotLoadIsToldAndLeftOutOfTheConfig()
+        {
+            App.ReadConfig();
+            App.Config.Clear();
+            string shown = null;
+            using (FeedServer server = new FeedServer(FeedServer.Rss("a")))
+            using (System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 100 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    Form form = Application.OpenForms.Cast<Form>().LastOrDefault();
+                    if (form is AddFeedDialog && form.DialogResult == DialogResult.None)
+                    {
+                        form.Controls["Address"].Text = server.Url.Replace("feed.xml", "missing.xml");
+                        ((Button)form.Controls["OK"]).PerformClick();
+                    }
+                    else if (form != null && form.Modal && !(form is AddFeedDialog))
+                    {
+                        shown = form.Text;
+                        form.Close();
+                    }
+                };
+                timer.Start();
+                Call("AddFeed_Click", null, EventArgs.Empty);
+            }
+            Assert.Equal("Add feed", shown);
+            Assert.Empty(App.ReadConfig());
+        }
+
+        [Fact]
         public void MarkAllAsReadMarksEveryItemOfTheFileAndRebuildsTheTree()
         {
             string file = LoadFeed();
@@ -100,7 +186,7 @@ namespace FormView.Tests
             Assert.False(items.Nodes[0].Nodes[1].NodeFont.Bold);
         }
 
-        // the start disposes the window before Environment.Exit: an icon left to the finalizer hangs the exit
+        // the start disposes the window once it has run: an icon left to the finalizer hangs the exit
         [Fact]
         public void DisposingTheWindowDisposesItsTrayIcon()
         {

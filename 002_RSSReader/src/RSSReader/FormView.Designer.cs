@@ -205,6 +205,9 @@ namespace RSSReader
                 {
                     Logger.Instance.Log("FormView", "exception caught while trying to add new url to config file.");
                     Logger.Instance.Log("FormView", string.Format("exception message: {0}", ex.Message));
+                    App.Config.RemoveAt(App.Config.Count - 1);
+                    App.SaveConfig();
+                    System.Windows.Forms.MessageBox.Show(ex.Message, "Add feed");
                 }
             }
         }
@@ -250,7 +253,7 @@ namespace RSSReader
                 // set the font to regular!
                 Items.SelectedNode.NodeFont = new System.Drawing.Font(this.Font, System.Drawing.FontStyle.Regular);
                 // get the description from the rss feed and display it on the description box
-                Message.DocumentText = RSSFeed[pid].items[cid].description;
+                Message.DocumentText = NoScript + RSSFeed[pid].items[cid].description;
                 // mark item as read!
 
                 RSSFeed[pid].items[cid].isRead = true;
@@ -279,7 +282,7 @@ namespace RSSReader
             // if the user selects only a parent node:
             else if (RSSFeed[Items.SelectedNode.Index].items.Count > 0)
             {
-                Message.DocumentText = RSSFeed[Items.SelectedNode.Index].items[0].description;
+                Message.DocumentText = NoScript + RSSFeed[Items.SelectedNode.Index].items[0].description;
             }
         }
 

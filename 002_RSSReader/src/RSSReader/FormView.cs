@@ -39,10 +39,13 @@ namespace RSSReader
         }
 
         private delegate void RefreshTree(bool fromFile);
+        // feed HTML is shown under a policy that lets it run no script and load no plugin or frame
+        private const string NoScript = "<meta http-equiv=\"Content-Security-Policy\" content=\"script-src 'none'; object-src 'none'; frame-src 'none'\">";
         private void RefreshTreeView(bool fromFile)
         {
             // bold font for every unread child node
             System.Drawing.Font okfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Bold);
+            System.Drawing.Font readfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Regular);
             Logger.Instance.Log("FormView", "clearing the list.");
             Items.Nodes.Clear();
             Logger.Instance.Log("FormView", "cleared");
@@ -75,7 +78,7 @@ namespace RSSReader
                         }
                         else
                         {
-                            tempTreenodeArray[tc].NodeFont = new System.Drawing.Font(this.Items.Font, System.Drawing.FontStyle.Regular);
+                            tempTreenodeArray[tc].NodeFont = readfont;
                         }
                     }
                     System.Windows.Forms.TreeNode tempParentNode = new System.Windows.Forms.TreeNode("", tempTreenodeArray);
@@ -83,13 +86,13 @@ namespace RSSReader
                     if (tempRSSObject.unreadItems > 0)
                     {
                         // if item contains unread children, make it bold!
-                        tempParentNode.NodeFont = new System.Drawing.Font(this.Items.Font, System.Drawing.FontStyle.Bold);
+                        tempParentNode.NodeFont = okfont;
                         Logger.Instance.Log("FormView", string.Format("{0} unread items: {1}",tempRSSObject.title, tempRSSObject.unreadItems));
                         tempParentNode.Text = string.Format("{0} ({1})", tempRSSObject.title, tempRSSObject.unreadItems);
                     }
                     else
                     {
-                        tempParentNode.NodeFont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Regular);
+                        tempParentNode.NodeFont = readfont;
                         tempParentNode.Text = tempRSSObject.title;
                     }
 
@@ -100,13 +103,13 @@ namespace RSSReader
                 Logger.Instance.Log("FormView", "setting right side content to first feeds first item.");
                 if (RSSFeed[0].items.Count > 0)
                 {
-                    Message.DocumentText = RSSFeed[0].items[0].description;
+                    Message.DocumentText = NoScript + RSSFeed[0].items[0].description;
                 }
                 Logger.Instance.Log("FormView", "set.");
             }
         }
 
-        private void GetFeeds(bool firsttime)
+        private void GetFeeds(bool firsttime, List<RSSObject> feeds)
         {
             // create urllist variable
             List<string> urllist = new List<string>();
@@ -130,29 +133,31 @@ namespace RSSReader
                 {
                     pb.Invoke(new ProgressBarSplash.pbssetmax(pb.SetProgressBarMax), urllist.Count);
                 }
-                // for each url, add it to the feeds
-                try
+                // for each url, add it to the feeds; one that fails is logged and the others still load
+                foreach (string url in urllist)
                 {
-                    foreach (string url in urllist)
+                    try
                     {
                         if (url.Length > 0)
                         {
-                            RSSFeed.Add(Reader.getFeed(App.Config.Find(c => c.URL == url)));
+                            feeds.Add(Reader.getFeed(App.Config.Find(c => c.URL == url)));
                             // message
                             Logger.Instance.Log("FormView", string.Format("{0} added from configuration file.", url));
                             if (firsttime)
                             {
-                                pb.Invoke(new ProgressBarSplash.pbsincrease(pb.IncreaseProgressBar));
-                                pb.Invoke(new ProgressBarSplash.pbssettext(pb.SetLoadingText), "Loading " + RSSFeed[RSSFeed.Count-1].title);
+                                pb.Invoke(new ProgressBarSplash.pbssettext(pb.SetLoadingText), "Loading " + feeds[feeds.Count-1].title);
                             }
                         }
                     }
-                    
-                }
-                catch (Exception e)
-                {
-                    Logger.Instance.Log("FormView", string.Format("error while adding feeds."));
-                    Logger.Instance.Log("FormView", string.Format("exception message was: {0}. \n Stack trace: {1}\n", e.Message, e.StackTrace));
+                    catch (Exception e)
+                    {
+                        Logger.Instance.Log("FormView", string.Format("error while adding feeds."));
+                        Logger.Instance.Log("FormView", string.Format("exception message was: {0}. \n Stack trace: {1}\n", e.Message, e.StackTrace));
+                    }
+                    if (firsttime)
+                    {
+                        pb.Invoke(new ProgressBarSplash.pbsincrease(pb.IncreaseProgressBar));
+                    }
                 }
             }
             else
@@ -184,7 +189,7 @@ namespace RSSReader
             // create splash screen instance
             var splash = ProgressBarSplash.GetInstance();
             // start new thread for background job
-            Thread t = new Thread(UpdateFeedsBackgroundWorker);
+            Thread t = new Thread(UpdateFeedsBackgroundWorker) { IsBackground = true };
             Logger.Instance.Log("FormView", "started thread to update tree");
             t.Start();
 
@@ -199,25 +204,30 @@ namespace RSSReader
             bool firsttime = true;
             if (RSSFeed.Count > 0)
             {
-                for (int i = 0; i < RSSFeed.Count; i++)
-                {
-                    for (int j = 0; j < RSSFeed[i].items.Count; j++)
-                    {
-                        RSSFeed[i].items[j] = null;
-                    }
-                    RSSFeed[i] = null;
-                }
                 firsttime = false;
             }
 
-            RSSFeed = new List<RSSObject>();
+            // the new feeds are read into a list of their own and handed to the window on its thread
+            List<RSSObject> feeds = new List<RSSObject>();
             // get feeds
-            GetFeeds(firsttime);
+            GetFeeds(firsttime, feeds);
 
 
+            List<RSSObject> old = RSSFeed;
             if (Items.InvokeRequired)
             {
-                Items.Invoke(new RefreshTree(RefreshTreeView), false);
+                Items.Invoke(new MethodInvoker(delegate { RSSFeed = feeds; RefreshTreeView(false); }));
+            }
+            else
+                RSSFeed = feeds;
+            // the window reads the new list now: let go of the old one
+            for (int i = 0; i < old.Count; i++)
+            {
+                for (int j = 0; j < old[i].items.Count; j++)
+                {
+                    old[i].items[j] = null;
+                }
+                old[i] = null;
             }
 
             // wait 2 minute, for next to happend!
@@ -225,7 +235,7 @@ namespace RSSReader
 
             // wait and run again!
             Logger.Instance.Log("FormView", "started thread to update tree");
-            Thread t = new Thread(UpdateFeedsBackgroundWorker);
+            Thread t = new Thread(UpdateFeedsBackgroundWorker) { IsBackground = true };
             t.Start();
         }
 

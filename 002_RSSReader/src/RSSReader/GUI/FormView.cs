@@ -20,6 +20,9 @@ namespace RSSReader.GUI
 
         private delegate void RefreshTree(bool fromFile);
 
+        // feed HTML is shown under a policy that lets it run no script and load no plugin or frame
+        private const string NoScript = "<meta http-equiv=\"Content-Security-Policy\" content=\"script-src 'none'; object-src 'none'; frame-src 'none'\">";
+
         private IContainer components;
         private System.Windows.Forms.SplitContainer MainContainer;
         private System.Windows.Forms.TreeView Items;
@@ -74,6 +77,7 @@ namespace RSSReader.GUI
             if (this.RSSFeed.Count > 0)
             {
                 Font UnreadItems = new Font(this.Items.Font, FontStyle.Bold);
+                Font ReadItems = new Font(this.Items.Font, FontStyle.Regular);
                 Logger.Instance.Log("FormView", "creating new treenode for each rss feed...");
                 foreach (RSSObject feed in this.RSSFeed)
                 {
@@ -84,31 +88,32 @@ namespace RSSReader.GUI
                         if (!feed.items[i].isRead)
                             node[i].NodeFont = UnreadItems;
                         else
-                            node[i].NodeFont = new Font(this.Items.Font, FontStyle.Regular);
+                            node[i].NodeFont = ReadItems;
                     }
 
                     TreeNode item = new TreeNode("", node);
                     if (feed.unreadItems > 0)
                     {
-                        item.NodeFont = new Font(this.Items.Font, FontStyle.Bold);
+                        item.NodeFont = UnreadItems;
                         Logger.Instance.Log("FormView", String.Format("{0} unread items: {1}", feed.title, feed.unreadItems));
                         item.Text = String.Format("{0} ({1})", feed.title, feed.unreadItems);
                     }
                     else
                     {
-                        item.NodeFont = new Font(this.Items.Font, FontStyle.Regular);
+                        item.NodeFont = ReadItems;
                         item.Text = feed.title;
                     }
                     this.Items.Nodes.Add(item);
                 }
                 Logger.Instance.Log("FormView", "created.");
                 Logger.Instance.Log("FormView", "setting right side content to first feeds first item.");
-                this.Message.DocumentText = this.RSSFeed[0].items[0].description;
+                if (this.RSSFeed[0].items.Count > 0)
+                    this.Message.DocumentText = NoScript + this.RSSFeed[0].items[0].description;
                 Logger.Instance.Log("FormView", "set.");
             }
         }
 
-        private void GetFeeds(bool firsttime)
+        private void GetFeeds(bool firsttime, List<RSSObject> feeds)
         {
             ProgressBarSplash splash = null;
             
@@ -120,11 +125,13 @@ namespace RSSReader.GUI
                 if (splash != null)
                     splash.Invoke(new ProgressBarSplash.pbssetmax(splash.SetProgressBarMax), App.Config.Count);
                 
-                foreach (Config config in App.Config)
+                // by index: a feed added from the menu while this runs is read too, where a foreach would throw
+                for (int i = 0; i < App.Config.Count; i++)
                 {
+                    Config config = App.Config[i];
                     try
                     {
-                        RSSFeed.Add(Reader.getFeed(config));
+                        feeds.Add(Reader.getFeed(config));
                         Logger.Instance.Log("FormView", string.Format("{0} added from configuration file.", config.URL));
                     }
                     catch (Exception e)
@@ -161,7 +168,7 @@ namespace RSSReader.GUI
         public void ShowView()
         {
             ProgressBarSplash splash = ProgressBarSplash.GetInstance();
-            Thread thr = new Thread(UpdateFeedsBackgroundWorker);
+            Thread thr = new Thread(UpdateFeedsBackgroundWorker) { IsBackground = true };
             Logger.Instance.Log("FormView", "started thread to update tree");
             thr.Start();
 
@@ -176,28 +183,33 @@ namespace RSSReader.GUI
             bool firsttime = true;
             if (RSSFeed.Count > 0)
             {
-                for (int i = 0; i < RSSFeed.Count; i++)
-                {
-                    for (int j = 0; j < RSSFeed[i].items.Count; j++)
-                    {
-                        RSSFeed[i].items[j] = null;
-                    }
-                    RSSFeed[i] = null;
-                }
                 firsttime = false;
             }
-            RSSFeed = new List<RSSObject>();
+            // the new feeds are read into a list of their own and handed to the window on its thread
+            List<RSSObject> feeds = new List<RSSObject>();
             Logger.Instance.Log("FormView", "getting feeds");
             Logger.Instance.Log("FormView", "firsttime: " + firsttime.ToString());
-            this.GetFeeds(firsttime);
+            this.GetFeeds(firsttime, feeds);
             Logger.Instance.Log("FormView", "finished");
+            List<RSSObject> old = RSSFeed;
             if (this.Items.InvokeRequired)
             {
-                this.Items.Invoke(new RefreshTree(this.RefreshTreeView), false);
+                this.Items.Invoke(new MethodInvoker(delegate { RSSFeed = feeds; this.RefreshTreeView(false); }));
+            }
+            else
+                RSSFeed = feeds;
+            // the window reads the new list now: let go of the old one
+            for (int i = 0; i < old.Count; i++)
+            {
+                for (int j = 0; j < old[i].items.Count; j++)
+                {
+                    old[i].items[j] = null;
+                }
+                old[i] = null;
             }
             Thread.Sleep(120 * 1000); //every two minutes
             Logger.Instance.Log("FormView", "started thread to update tree");
-            Thread thr = new Thread(UpdateFeedsBackgroundWorker);
+            Thread thr = new Thread(UpdateFeedsBackgroundWorker) { IsBackground = true };
             thr.Start();
         }
 
@@ -448,6 +460,9 @@ namespace RSSReader.GUI
                 {
                     Logger.Instance.Log("FormView", "exception caught while trying to add new url to config file.");
                     Logger.Instance.Log("FormView", string.Format("exception message: {0}", exc.Message));
+                    App.Config.RemoveAt(App.Config.Count - 1);
+                    App.SaveConfig();
+                    MessageBox.Show(exc.Message, "Add feed");
                     return;
                 }
             }
@@ -489,7 +504,7 @@ namespace RSSReader.GUI
                 int pid = this.Items.SelectedNode.Parent.Index;
                 int cid = this.Items.SelectedNode.Index;
                 this.Items.SelectedNode.NodeFont = new Font(this.Font, FontStyle.Regular);
-                this.Message.DocumentText = this.RSSFeed[pid].items[cid].description;
+                this.Message.DocumentText = NoScript + this.RSSFeed[pid].items[cid].description;
                 this.RSSFeed[pid].items[cid].isRead = true;
                 Logger.Instance.Log("FormView", String.Format("updating xml file {0}", this.RSSFeed[pid].filename));
                 XDocument xDoc = XDocument.Load(this.RSSFeed[pid].filename);
@@ -511,9 +526,9 @@ namespace RSSReader.GUI
                 }
                 Logger.Instance.Log("FormView", "updated");
             }
-            else
+            else if (this.RSSFeed[this.Items.SelectedNode.Index].items.Count > 0)
             {
-                this.Message.DocumentText = this.RSSFeed[this.Items.SelectedNode.Index].items[0].description;
+                this.Message.DocumentText = NoScript + this.RSSFeed[this.Items.SelectedNode.Index].items[0].description;
             }
         }
 

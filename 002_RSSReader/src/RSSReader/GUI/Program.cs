@@ -15,9 +15,8 @@ namespace RSSReader.GUI
         {
             View = FormView.GetInstance();
             View.ShowView();
-            // the tray icon goes with its window; the feed updater is a foreground thread that never ends: leave with the window
+            // the tray icon goes with its window
             ((Form)View).Dispose();
-            Environment.Exit(0);
         }
     }
 }
