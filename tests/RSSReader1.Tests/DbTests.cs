@@ -84,7 +84,7 @@ namespace RSSReader1.Tests
             var acts = new[] { Act(1, 1, "Старый", "a", 3), Act(2, 1, "Новый", "It''s", 0), Act(3, 7, "x", "x") };
             Assert.True(Add(acts.Take(2), new[] { Message(1, "Первое"), Message(2, "Второе") }, ref newMessages, ref lastId));
             Assert.Equal(2, newMessages);
-            Assert.Equal("Второе", DB.GeTitleById(_db, lastId));
+            Assert.Equal("Второе", DB.GetTitleById(_db, lastId));
 
             DataView laws = DB.GetNewsForGroup(_db, 1);
             Assert.Equal(new[] { "ID", "GroupID", "Title", "Type", "Received", "Status", "IsFavourite", "IsRemoved" },
@@ -188,7 +188,7 @@ namespace RSSReader1.Tests
 
             Assert.Equal(1, newMessages);
             Assert.Equal(text, DB.GetDescriptionById(_db, lastId));
-            Assert.Equal("Срок заканчивается через 2 недели.  Продлить лицензию", DB.GeTitleById(_db, lastId));
+            Assert.Equal("Срок заканчивается через 2 недели.  Продлить лицензию", DB.GetTitleById(_db, lastId));
             Assert.Equal(1, DB.CountUnreadNewsForGroup(_db, 7));
             Assert.Equal(0, DB.CountAllUnreadNews(_db));
         }

@@ -73,8 +73,8 @@ namespace RSSReader1.Tests
         [Fact]
         public void FontStepsCountTheTagsAndImagesPointAtTheCurrentFolder()
         {
-            Assert.Equal(2, Utils.CountAgreements("<big><big>текст</big></big>", "<big>"));
-            Assert.Equal(0, Utils.CountAgreements("текст", "<small>"));
+            Assert.Equal(2, Utils.CountOccurrences("<big><big>текст</big></big>", "<big>"));
+            Assert.Equal(0, Utils.CountOccurrences("текст", "<small>"));
             Assert.Equal("<IMG SRC=\"" + Directory.GetCurrentDirectory() + "\\TypeImages\\1.gif\">",
                 Utils.ReplaceCurDirInDescription("<IMG SRC=\"<pathToCurDir>\\TypeImages\\1.gif\">"));
         }

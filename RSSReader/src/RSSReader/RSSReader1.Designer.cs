@@ -32,7 +32,7 @@ namespace RSSReader
             treeNode6});
             DevExpress.XtraGrid.GridLevelNode gridLevelNode1 = new DevExpress.XtraGrid.GridLevelNode();
             this.pnlTop = new System.Windows.Forms.Panel();
-            this.puctTopRight = new System.Windows.Forms.PictureBox();
+            this.pictTopRight = new System.Windows.Forms.PictureBox();
             this.pictTopLeft = new System.Windows.Forms.PictureBox();
             this.lblToday = new System.Windows.Forms.Label();
             this.btnClose = new System.Windows.Forms.Button();
@@ -92,7 +92,7 @@ namespace RSSReader
             this.printDocument = new System.Drawing.Printing.PrintDocument();
             this.toolTipButton = new System.Windows.Forms.ToolTip(this.components);
             this.pnlTop.SuspendLayout();
-            ((System.ComponentModel.ISupportInitialize)(this.puctTopRight)).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)(this.pictTopRight)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictTopLeft)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictTitle)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictEagle)).BeginInit();
@@ -126,7 +126,7 @@ namespace RSSReader
             // 
             // pnlTop
             // 
-            this.pnlTop.Controls.Add(this.puctTopRight);
+            this.pnlTop.Controls.Add(this.pictTopRight);
             this.pnlTop.Controls.Add(this.pictTopLeft);
             this.pnlTop.Controls.Add(this.lblToday);
             this.pnlTop.Controls.Add(this.btnClose);
@@ -141,16 +141,16 @@ namespace RSSReader
             this.pnlTop.Size = new System.Drawing.Size(1167, 103);
             this.pnlTop.TabIndex = 0;
             // 
-            // puctTopRight
+            // pictTopRight
             // 
-            this.puctTopRight.Anchor = ((System.Windows.Forms.AnchorStyles)((System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Right)));
-            this.puctTopRight.BackColor = System.Drawing.Color.FromArgb(107, 8, 8);
-            this.puctTopRight.BackgroundImage = global::RSSReader.Properties.Resources.top_right1;
-            this.puctTopRight.Location = new System.Drawing.Point(1163, 0);
-            this.puctTopRight.Name = "puctTopRight";
-            this.puctTopRight.Size = new System.Drawing.Size(6, 6);
-            this.puctTopRight.TabIndex = 44;
-            this.puctTopRight.TabStop = false;
+            this.pictTopRight.Anchor = ((System.Windows.Forms.AnchorStyles)((System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Right)));
+            this.pictTopRight.BackColor = System.Drawing.Color.FromArgb(107, 8, 8);
+            this.pictTopRight.BackgroundImage = global::RSSReader.Properties.Resources.top_right1;
+            this.pictTopRight.Location = new System.Drawing.Point(1163, 0);
+            this.pictTopRight.Name = "pictTopRight";
+            this.pictTopRight.Size = new System.Drawing.Size(6, 6);
+            this.pictTopRight.TabIndex = 44;
+            this.pictTopRight.TabStop = false;
             // 
             // pictTopLeft
             // 
@@ -401,7 +401,7 @@ namespace RSSReader
             this.splitContainerRight.Size = new System.Drawing.Size(1167, 433);
             this.splitContainerRight.SplitterDistance = 854;
             this.splitContainerRight.TabIndex = 0;
-            this.splitContainerRight.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainer1_SplitterMoved);
+            this.splitContainerRight.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainerRight_SplitterMoved);
             // 
             // splitContainerLeft
             // 
@@ -419,7 +419,7 @@ namespace RSSReader
             this.splitContainerLeft.Size = new System.Drawing.Size(854, 433);
             this.splitContainerLeft.SplitterDistance = 248;
             this.splitContainerLeft.TabIndex = 1;
-            this.splitContainerLeft.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainer2_SplitterMoved);
+            this.splitContainerLeft.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitContainerLeft_SplitterMoved);
             // 
             // treeNews
             // 
@@ -652,7 +652,7 @@ namespace RSSReader
             this.dxGridViewNews.OptionsCustomization.AllowQuickHideColumns = false;
             this.dxGridViewNews.OptionsNavigation.AutoMoveRowFocus = false;
             this.dxGridViewNews.OptionsSelection.MultiSelect = true;
-            this.dxGridViewNews.RowClick += new DevExpress.XtraGrid.Views.Grid.RowClickEventHandler(this.dxGridViewNews_RowClick_1);
+            this.dxGridViewNews.RowClick += new DevExpress.XtraGrid.Views.Grid.RowClickEventHandler(this.dxGridViewNews_RowClick);
             this.dxGridViewNews.RowCellClick += new DevExpress.XtraGrid.Views.Grid.RowCellClickEventHandler(this.dxGridViewNews_RowCellClick);
             this.dxGridViewNews.CustomDrawGroupRow += new DevExpress.XtraGrid.Views.Base.RowObjectCustomDrawEventHandler(this.dxGridViewNews_CustomDrawGroupRow);
             this.dxGridViewNews.ColumnWidthChanged += new DevExpress.XtraGrid.Views.Base.ColumnEventHandler(this.dxGridViewNews_ColumnWidthChanged);
@@ -841,7 +841,7 @@ namespace RSSReader
             // 
             this.timerUpdate.Enabled = true;
             this.timerUpdate.Interval = 10800000;
-            this.timerUpdate.Tick += new System.EventHandler(this.timer1_Tick);
+            this.timerUpdate.Tick += new System.EventHandler(this.timerUpdate_Tick);
             // 
             // RSSReader1
             // 
@@ -864,7 +864,7 @@ namespace RSSReader
             this.Load += new System.EventHandler(this.RSSReader_Load);
             this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.RSSReader_FormClosed);
             this.pnlTop.ResumeLayout(false);
-            ((System.ComponentModel.ISupportInitialize)(this.puctTopRight)).EndInit();
+            ((System.ComponentModel.ISupportInitialize)(this.pictTopRight)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictTopLeft)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictTitle)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictEagle)).EndInit();
@@ -948,7 +948,7 @@ namespace RSSReader
         private System.Windows.Forms.WebBrowser contentWB1;
         private System.Windows.Forms.PictureBox pictBottomLeft;
         private System.Windows.Forms.PictureBox pictTopLeft;
-        private System.Windows.Forms.PictureBox puctTopRight;
+        private System.Windows.Forms.PictureBox pictTopRight;
         private System.Windows.Forms.PictureBox pictBottomRight;
         private System.Windows.Forms.ImageList imgListStars;
         private System.Windows.Forms.Button btnBuy;

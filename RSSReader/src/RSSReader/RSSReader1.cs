@@ -72,7 +72,7 @@ namespace RSSReader
         private bool _formWasLoaded = false;
         private bool _groupingHandlersAdded;
         private bool _scroll;
-        private HTMLWindowEvents2_Event _ievents3;
+        private HTMLWindowEvents2_Event _windowEvents;
 
         private Buy.LicensePeriod _licPeriod;
         private Buy.PayMethod _payMethod;
@@ -358,7 +358,7 @@ namespace RSSReader
                 txtSearch.ForeColor = Color.Gray;
             }
         }
-        private void timer1_Tick(object sender, EventArgs e)
+        private void timerUpdate_Tick(object sender, EventArgs e)
         {
             UpdateActs();
         }
@@ -585,7 +585,7 @@ namespace RSSReader
             }
         }
 
-        private void dxGridViewNews_RowClick_1(object sender, RowClickEventArgs e)
+        private void dxGridViewNews_RowClick(object sender, RowClickEventArgs e)
         {
             if (e.Clicks == 2)
             {
@@ -1126,17 +1126,17 @@ namespace RSSReader
                         e.Graphics.DrawImage(imgListFolders.Images["folder_opened.png"], e.Bounds.Left + (treeNews.Indent) + 3, e.Bounds.Top);
                     }
 
-                    int h = e.Bounds.Height, _fHeight = f.Height, _left;
+                    int h = e.Bounds.Height, fontHeight = f.Height, left;
                     if (e.Node.Nodes.Count != 0)
                     {
-                        _left = imgListFolders.Images["folder_opened.png"].Width + e.Bounds.Left + 6;
+                        left = imgListFolders.Images["folder_opened.png"].Width + e.Bounds.Left + 6;
                     }
                     else
                     {
-                        _left = imgListFolders.Images["folder_opened.png"].Width + e.Bounds.Left + (treeNews.Indent) + 6;
+                        left = imgListFolders.Images["folder_opened.png"].Width + e.Bounds.Left + (treeNews.Indent) + 6;
                     }
 
-                    e.Graphics.DrawString(e.Node.Text, f, Brushes.Black, _left, (e.Bounds.Top + ((h - _fHeight) / 2)));
+                    e.Graphics.DrawString(e.Node.Text, f, Brushes.Black, left, (e.Bounds.Top + ((h - fontHeight) / 2)));
                 }
             
             }
@@ -1219,7 +1219,7 @@ namespace RSSReader
 
             if (_editorMessagesNewCount == 1 && _lastLoadedMessageId != 0)
             {
-                message = DB.GeTitleById(_db, _lastLoadedMessageId);
+                message = DB.GetTitleById(_db, _lastLoadedMessageId);
             }
             else if (_editorMessagesNewCount > 1)
             {
@@ -1254,7 +1254,7 @@ namespace RSSReader
 
         private void buttonFontPlus_Click(object sender, EventArgs e)
         {
-            if (Utils.CountAgreements(contentWB1.DocumentText, "<big>") < 4)
+            if (Utils.CountOccurrences(contentWB1.DocumentText, "<big>") < 4)
             {
                 bool isSmall = false;
                 if (contentWB1.DocumentText.Contains("<small>") && contentWB1.DocumentText.IndexOf("<small>") == 0)
@@ -1274,7 +1274,7 @@ namespace RSSReader
         }
         private void buttonFontMinus_Click(object sender, EventArgs e)
         {
-            if (Utils.CountAgreements(contentWB1.DocumentText, "<small>") < 2)
+            if (Utils.CountOccurrences(contentWB1.DocumentText, "<small>") < 2)
             {
                 bool isBig = false;
                 if (contentWB1.DocumentText.Contains("<big>") && contentWB1.DocumentText.IndexOf("<big>") == 0)
@@ -1302,8 +1302,8 @@ namespace RSSReader
 
         private void contentWB1_DocumentCompleted(object sender, WebBrowserDocumentCompletedEventArgs e)
         {
-            _ievents3 = (HTMLWindowEvents2_Event)contentWB1.Document.Window.DomWindow;
-            _ievents3.onscroll += new HTMLWindowEvents2_onscrollEventHandler(ievents3_onscroll);
+            _windowEvents = (HTMLWindowEvents2_Event)contentWB1.Document.Window.DomWindow;
+            _windowEvents.onscroll += new HTMLWindowEvents2_onscrollEventHandler(windowEvents_onscroll);
             HtmlElement buyLink = contentWB1.Document.GetElementById("buyLink");
             if (buyLink != null)
             {
@@ -1311,7 +1311,7 @@ namespace RSSReader
             }
         }
 
-        private void ievents3_onscroll(IHTMLEventObj pEvtObj)
+        private void windowEvents_onscroll(IHTMLEventObj pEvtObj)
         {
             if (_scroll)
             {
@@ -1505,7 +1505,7 @@ namespace RSSReader
         {
             pictMessagesBack.BackgroundImage = global::RSSReader.Properties.Resources.btn_back_center_checked;
             btnRedaction.BackgroundImage = global::RSSReader.Properties.Resources.redaction_button_checked;
-            lblCountMsgsFromEditors.Image = global::RSSReader.Properties.Resources.btn_back_center_checked;;
+            lblCountMsgsFromEditors.Image = global::RSSReader.Properties.Resources.btn_back_center_checked;
         }
 
         private void dxGridViewNews_ColumnWidthChanged(object sender, ColumnEventArgs e)
@@ -1513,7 +1513,7 @@ namespace RSSReader
             dxGridViewNews.SaveLayoutToXml(String.Format("{0}\\{1}", Directory.GetCurrentDirectory(), gridLayout));
         }
 
-        private void splitContainer1_SplitterMoved(object sender, SplitterEventArgs e)
+        private void splitContainerRight_SplitterMoved(object sender, SplitterEventArgs e)
         {
             if (_formWasLoaded)
             {
@@ -1521,7 +1521,7 @@ namespace RSSReader
             }
         }
 
-        private void splitContainer2_SplitterMoved(object sender, SplitterEventArgs e)
+        private void splitContainerLeft_SplitterMoved(object sender, SplitterEventArgs e)
         {
             if (_formWasLoaded)
             {

@@ -25,7 +25,7 @@ namespace RSSReader
         private Label lblSurname;
         private Label lblTelephone;
         private Label lblTelephoneInfo;
-        private PictureBox puctTopRight;
+        private PictureBox pictTopRight;
         private PictureBox pictBottomLeft;
         private PictureBox pictBottomRight;
         private PictureBox pictLeft;
@@ -219,7 +219,7 @@ namespace RSSReader
             this.pictLeft = new PictureBox();
             this.pictRight = new PictureBox();
             this.pictTopLeft = new PictureBox();
-            this.puctTopRight = new PictureBox();
+            this.pictTopRight = new PictureBox();
             this.pictureBox2 = new PictureBox();
             this.INNTextBox = new TextBox();
             this.label1 = new Label();
@@ -234,7 +234,7 @@ namespace RSSReader
             ((ISupportInitialize) this.pictLeft).BeginInit();
             ((ISupportInitialize) this.pictRight).BeginInit();
             ((ISupportInitialize) this.pictTopLeft).BeginInit();
-            ((ISupportInitialize) this.puctTopRight).BeginInit();
+            ((ISupportInitialize) this.pictTopRight).BeginInit();
             ((ISupportInitialize) this.pictureBox2).BeginInit();
             base.SuspendLayout();
             this.btnToStep1.BackColor = Color.Transparent;
@@ -389,13 +389,13 @@ namespace RSSReader
             this.pictTopLeft.Size = new Size(6, 6);
             this.pictTopLeft.TabIndex = 0x30;
             this.pictTopLeft.TabStop = false;
-            this.puctTopRight.BackColor = Color.FromArgb(0x6b, 8, 8);
-            this.puctTopRight.BackgroundImage = Resources.top_right;
-            this.puctTopRight.Location = new Point(0x1fb, 0);
-            this.puctTopRight.Name = "puctTopRight";
-            this.puctTopRight.Size = new Size(6, 6);
-            this.puctTopRight.TabIndex = 0x2f;
-            this.puctTopRight.TabStop = false;
+            this.pictTopRight.BackColor = Color.FromArgb(0x6b, 8, 8);
+            this.pictTopRight.BackgroundImage = Resources.top_right;
+            this.pictTopRight.Location = new Point(0x1fb, 0);
+            this.pictTopRight.Name = "pictTopRight";
+            this.pictTopRight.Size = new Size(6, 6);
+            this.pictTopRight.TabIndex = 0x2f;
+            this.pictTopRight.TabStop = false;
             this.pictureBox2.Image = Resources.Step_2;
             this.pictureBox2.Location = new Point(2, 0x35);
             this.pictureBox2.Name = "pictureBox2";
@@ -443,7 +443,7 @@ namespace RSSReader
             base.Controls.Add(this.label2);
             base.Controls.Add(this.pictureBox2);
             base.Controls.Add(this.pictTopLeft);
-            base.Controls.Add(this.puctTopRight);
+            base.Controls.Add(this.pictTopRight);
             base.Controls.Add(this.pictBottomRight);
             base.Controls.Add(this.pictBottomLeft);
             base.Controls.Add(this.pictureBox1);
@@ -474,7 +474,7 @@ namespace RSSReader
             ((ISupportInitialize) this.pictLeft).EndInit();
             ((ISupportInitialize) this.pictRight).EndInit();
             ((ISupportInitialize) this.pictTopLeft).EndInit();
-            ((ISupportInitialize) this.puctTopRight).EndInit();
+            ((ISupportInitialize) this.pictTopRight).EndInit();
             ((ISupportInitialize) this.pictureBox2).EndInit();
             base.ResumeLayout(false);
             base.PerformLayout();

@@ -199,7 +199,7 @@ namespace RSSReader
         /// <summary>
         /// How many times the part occurs in the text.
         /// </summary>
-        public static int CountAgreements(string text, string part)
+        public static int CountOccurrences(string text, string part)
         {
             int count = 0;
             for (int i = text.IndexOf(part, StringComparison.Ordinal); i >= 0; i = text.IndexOf(part, i + part.Length, StringComparison.Ordinal))

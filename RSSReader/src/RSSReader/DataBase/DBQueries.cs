@@ -65,7 +65,7 @@ namespace RSSReader
             return Convert.ToString(db.ExecuteScalar("SELECT Description FROM News WHERE ID = @p0", id));
         }
 
-        public static string GeTitleById(SQLiteDatabase db, int id)
+        public static string GetTitleById(SQLiteDatabase db, int id)
         {
             return Convert.ToString(db.ExecuteScalar("SELECT Title FROM News WHERE ID = @p0", id));
         }
