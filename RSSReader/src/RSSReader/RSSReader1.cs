@@ -87,7 +87,7 @@ namespace RSSReader
             dxGridViewNews.RowStyle += delegate(object sender, RowStyleEventArgs e)
             {
 
-                if (Convert.ToInt32(dxGridViewNews.GetRowCellValue(e.RowHandle, "Status")) == 1)
+                if (Convert.ToInt32(dxGridViewNews.GetRowCellValue(e.RowHandle, "Status")) == (int)Data.Statuses.NotReaded)
                 {
                     e.Appearance.Font = new System.Drawing.Font(dxGridNews.Font, FontStyle.Bold);
                 }
@@ -445,22 +445,22 @@ namespace RSSReader
                     dxGridNews.DataSource = DB.GetAllNews(_db);
                     break;
                 case NewsType.DocLaws:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 1);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.FederalLaws);
                     break;
                 case NewsType.DocGovernment:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 2);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.GovernmentRegulations);
                     break;
                 case NewsType.DocOrders:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 3);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.MinistriesOrders);
                     break;
                 case NewsType.DocLetters:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 4);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.MinistriesLetters);
                     break;
                 case NewsType.DocJud:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 5);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicalDecisions);
                     break;
                 case NewsType.DocInfo:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 6);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.InfoLetters);
                     break;
                 case NewsType.Favourite:
                     dxGridNews.DataSource = DB.GetFavouriteNews(_db);
@@ -469,7 +469,7 @@ namespace RSSReader
                     dxGridNews.DataSource = DB.GetRemovedNews(_db);
                     break;
                 case NewsType.Redaction:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, 7);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.RedactionMessages);
                     break;
                 case NewsType.FoundByPhrase:
                     dxGridNews.DataSource = DB.FindByPhrase(_db, txtSearch.Text);
@@ -694,7 +694,7 @@ namespace RSSReader
                             int status = -1;
                             int.TryParse(dxGridViewNews.GetRowCellValue(selectedRows[0], "ID").ToString(), out id);
                             int.TryParse(dxGridViewNews.GetRowCellValue(selectedRows[0], "Status").ToString(), out status);
-                            if (id != -1 && status == 1)
+                            if (id != -1 && status == (int)Data.Statuses.NotReaded)
                             {
                                 DB.UpdateNewsReaded(_db, id);
                                 int saveHandle = dxGridViewNews.GetSelectedRows()[0];
@@ -794,7 +794,7 @@ namespace RSSReader
                         int status = -1;
                         int.TryParse(dxGridViewNews.GetRowCellValue(e.RowHandle, "ID").ToString(), out id);
                         int.TryParse(dxGridViewNews.GetRowCellValue(e.RowHandle, "Status").ToString(), out status);
-                        if (id != -1 && status == 1)
+                        if (id != -1 && status == (int)Data.Statuses.NotReaded)
                         {
                             DB.UpdateNewsReaded(_db, id);
                             int saveHandle = dxGridViewNews.GetSelectedRows()[0];
@@ -903,7 +903,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Text = "Все документы";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 1);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.FederalLaws);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocLaws"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -915,7 +915,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocLaws"].Text = "Федеральные законы. Указы";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 2);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.GovernmentRegulations);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocGovernment"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -927,7 +927,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocGovernment"].Text = "Постановления правительства";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 3);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.MinistriesOrders);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocOrders"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -939,7 +939,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocOrders"].Text = "Приказы министерств";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 4);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.MinistriesLetters);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocLetters"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -951,7 +951,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocLetters"].Text = "Письма министерств";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 5);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicalDecisions);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocJud"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -963,7 +963,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocJud"].Text = "Судебные решения";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, 6);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.InfoLetters);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocInfo"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);
@@ -974,7 +974,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocInfo"].NodeFont = new Font(treeNews.Font, FontStyle.Regular);
                 treeNews.Nodes[0].Nodes["DocInfo"].Text = "Информационные письма";
             }
-            groupCount = DB.CountUnreadNewsForGroup(_db, 7);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.RedactionMessages);
             if (groupCount > 0)
             {
                 lblCountMsgsFromEditors.Text = "(" + groupCount.ToString() + ")";

@@ -45,7 +45,7 @@ namespace RSSReader
             using (DataSet feedData = new DataSet())
             {
                 int result = LoadData(request, postData, feedData, out error);
-                if (result != 1)
+                if (result != (int)RSSData.RssResult.Success)
                     return result;
 
                 DataTable items = feedData.Tables["item"];
@@ -104,7 +104,7 @@ namespace RSSReader
             using (DataSet messagesData = new DataSet())
             {
                 int result = LoadData(request, postData, messagesData, out error);
-                if (result != 1)
+                if (result != (int)RSSData.RssResult.Success)
                     return result;
 
                 DataTable items = messagesData.Tables["item"];
@@ -133,7 +133,7 @@ namespace RSSReader
                 }
             }
 
-            return 1;
+            return (int)RSSData.RssResult.Success;
         }
 
         private static HttpWebRequest CreateRequest(string url, int timeout)
@@ -167,15 +167,15 @@ namespace RSSReader
             catch (WebException ex)
             {
                 error = ex.ToString();
-                return 3;
+                return (int)RSSData.RssResult.TimedOut;
             }
             catch (Exception ex)
             {
                 error = ex.ToString();
-                return 2;
+                return (int)RSSData.RssResult.Failed;
             }
 
-            return 1;
+            return (int)RSSData.RssResult.Success;
         }
 
         private string GenerateDescription(int docGroup, string ministry, string otchisla, string number,
@@ -270,25 +270,25 @@ namespace RSSReader
 
             switch (docGroup)
             {
-                case 1:
+                case (int)RSSData.DocumentGroup.FederalLaws:
                     name = "Закон ";
                     break;
-                case 2:
+                case (int)RSSData.DocumentGroup.GovernmentRegulations:
                     name = "Постановление ";
                     break;
-                case 3:
+                case (int)RSSData.DocumentGroup.MinistriesOrders:
                     name = "Приказ ";
                     break;
-                case 4:
+                case (int)RSSData.DocumentGroup.MinistriesLetters:
                     name = "Письмо ";
                     break;
-                case 5:
+                case (int)RSSData.DocumentGroup.JudicalDecisions:
                     name = "Судебное решение ";
                     break;
-                case 6:
+                case (int)RSSData.DocumentGroup.InfoLetters:
                     name = "Информационное письмо ";
                     break;
-                case 7:
+                case (int)RSSData.DocumentGroup.RedactionMessages:
                     name = "Сообщение ";
                     break;
             }
