@@ -180,7 +180,7 @@ namespace RSSReader
 
         private string GenerateDescription(int docGroup, string ministry, string otchisla, string number,
             string fullName, string description, string docsAuthor, string fulltext, string commAuthor,
-            string ministryName, string pathToImage, bool hasComments)
+            string typeName, string pathToImage, bool hasComments)
         {
             const string curDir = "<pathToCurDir>";
             string commentHeader = string.Format(
@@ -197,7 +197,7 @@ namespace RSSReader
             html.Append("</td>\n");
             html.Append("<td align=\"left\" valign=\"top\" width=30%>\n");
             html.Append("<font color=\"gray\"><small>\n");
-            html.Append(ministryName).Append("\n");
+            html.Append(typeName).Append("\n");
             html.Append("<br/>\n");
             html.Append("от ").Append(otchisla).Append("\n");
             html.Append("<br/>\n");
