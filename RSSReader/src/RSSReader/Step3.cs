@@ -154,31 +154,31 @@ namespace RSSReader {
                 // number.
                 if (this._method == 2)
                 {
-                    SaveFileDialog dialog1 = new SaveFileDialog();
-                    dialog1.FileName = "Квитанция для оплаты 'Нормативные акты' " + "на год";
-                    dialog1.DefaultExt = ".xls";
-                    dialog1.Filter = "Excel books 97-2003 (.xls)|*.xls";
-                    DialogResult result = dialog1.ShowDialog();
+                    SaveFileDialog dialog = new SaveFileDialog();
+                    dialog.FileName = "Квитанция для оплаты 'Нормативные акты' " + "на год";
+                    dialog.DefaultExt = ".xls";
+                    dialog.Filter = "Excel books 97-2003 (.xls)|*.xls";
+                    DialogResult result = dialog.ShowDialog();
                     if (result == DialogResult.OK)
                     {
                         // Cuts the executable path at its last directory separator, leaving its folder, so
                         // templates are found next to the program whatever the current directory
                         // is.
-                        string str = System.Windows.Forms.Application.ExecutablePath;
-                        str = str.Substring(0, str.LastIndexOf(Path.DirectorySeparatorChar));
-                        string destFileName = dialog1.FileName;
+                        string folder = System.Windows.Forms.Application.ExecutablePath;
+                        folder = folder.Substring(0, folder.LastIndexOf(Path.DirectorySeparatorChar));
+                        string destFileName = dialog.FileName;
                         // Overwrite is on, so an existing file at the chosen path is replaced
                         // without a further prompt; the template itself is only read.
-                        File.Copy(str + @"\orders\" + "Квитанция-год.xls", destFileName, true);
+                        File.Copy(folder + @"\orders\" + "Квитанция-год.xls", destFileName, true);
                         this.ExFile = destFileName;
                         // A fresh Excel instance starts on every click and is made visible so the
                         // user sees the filled form.
-                        Microsoft.Office.Interop.Excel.Application application1 = new Microsoft.Office.Interop.Excel.ApplicationClass();
-                        application1.Visible = true;
-                        Workbooks workbooks = application1.Workbooks;
+                        Microsoft.Office.Interop.Excel.Application application = new Microsoft.Office.Interop.Excel.ApplicationClass();
+                        application.Visible = true;
+                        Workbooks workbooks = application.Workbooks;
                         // The fifth and sixth arguments are Excel's open password and
                         // write-reservation password, and the rest are left at Excel's defaults.
-                        Workbook workbook = application1.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value , Missing.Value);
+                        Workbook workbook = application.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value , Missing.Value);
                         Sheets sheets = workbook.Worksheets;
                         Worksheet worksheet = (Worksheet) sheets.get_Item(1);
                         // Every value is written twice, to C23 and C9, C13 and C27, B12 and B26,
@@ -188,16 +188,9 @@ namespace RSSReader {
                         range = worksheet.get_Range("C9", "C9");
                         range.Value2 = Settings.Default.p4;
                         range = worksheet.get_Range("C13", "C13");
-                        Microsoft.Office.Interop.Excel.Range range8 = range;
                         // Builds day.month.year with no zero padding, so a single-digit day or
                         // month yields a single digit.
-                        string[] textArray1 = new string[5];
-                        textArray1[0] = DateTime.Now.Day.ToString();
-                        textArray1[1] = ".";
-                        textArray1[2] = DateTime.Now.Month.ToString();
-                        textArray1[3] = ".";
-                        textArray1[4] = DateTime.Now.Year.ToString();
-                        range8.Value2 = string.Concat(textArray1);
+                        range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
                         range = worksheet.get_Range("C27", "C27");
                         range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
                         range = worksheet.get_Range("B12", "B12");
@@ -208,52 +201,52 @@ namespace RSSReader {
                         range.Value2 = "Номер заказа: " + this._order;
                         // Fetches the workbook again as item 1 of this instance's collection,
                         // which is the one this code just opened in it.
-                        workbooks = application1.Workbooks;
+                        workbooks = application.Workbooks;
                         workbook = workbooks.get_Item(1);
                         // The written cells exist only inside Excel until Save stores them in the
                         // copied file, so Save must come before Quit.
                         workbook.Save();
-                        application1.Quit();
+                        application.Quit();
                     }
                 }
                 else
                 {
-                    SaveFileDialog dialog2 = new SaveFileDialog();
-                    dialog2.FileName = "Счет для оплаты 'Нормативные акты' на год";
-                    dialog2.DefaultExt = ".xls";
-                    dialog2.Filter = "Excel books 97-2003 (.xls)|*.xls";
-                    DialogResult result2 = dialog2.ShowDialog();
+                    SaveFileDialog dialog = new SaveFileDialog();
+                    dialog.FileName = "Счет для оплаты 'Нормативные акты' на год";
+                    dialog.DefaultExt = ".xls";
+                    dialog.Filter = "Excel books 97-2003 (.xls)|*.xls";
+                    DialogResult result = dialog.ShowDialog();
                     // Cancelling ends the handler here, before any copy is made or Excel is
                     // started.
-                    if (result2 != DialogResult.OK)
+                    if (result != DialogResult.OK)
                     {
                         return;
                     }
-                    string str2 = System.Windows.Forms.Application.ExecutablePath;
-                    str2 = str2.Substring(0, str2.LastIndexOf(Path.DirectorySeparatorChar));
-                    string str3 = dialog2.FileName;
-                    File.Copy(str2 + @"\orders\" + "Счет-год.xls", str3, true);
-                    this.ExFile = str3;
-                    Microsoft.Office.Interop.Excel.Application application2 = new Microsoft.Office.Interop.Excel.ApplicationClass();
-                    application2.Visible = true;
-                    Workbooks workbooks2 = application2.Workbooks;
-                    Workbook workbook2 = application2.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
-                    Sheets sheets2 = workbook2.Worksheets;
-                    Worksheet worksheet2 = (Worksheet) sheets2.get_Item(1);
+                    string folder = System.Windows.Forms.Application.ExecutablePath;
+                    folder = folder.Substring(0, folder.LastIndexOf(Path.DirectorySeparatorChar));
+                    string destFileName = dialog.FileName;
+                    File.Copy(folder + @"\orders\" + "Счет-год.xls", destFileName, true);
+                    this.ExFile = destFileName;
+                    Microsoft.Office.Interop.Excel.Application application = new Microsoft.Office.Interop.Excel.ApplicationClass();
+                    application.Visible = true;
+                    Workbooks workbooks = application.Workbooks;
+                    Workbook workbook = application.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
+                    Sheets sheets = workbook.Worksheets;
+                    Worksheet worksheet = (Worksheet) sheets.get_Item(1);
                     // Invoice layout: setting p7 goes to C18, the date to D16 and the order number
                     // to B16.
-                    Microsoft.Office.Interop.Excel.Range range2 = worksheet2.get_Range("C18", "C18");
-                    range2.Value2 = Settings.Default.p7;
-                    range2 = worksheet2.get_Range("D16", "D16");
-                    range2.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
-                    range2 = worksheet2.get_Range("B16", "B16");
+                    Microsoft.Office.Interop.Excel.Range range = worksheet.get_Range("C18", "C18");
+                    range.Value2 = Settings.Default.p7;
+                    range = worksheet.get_Range("D16", "D16");
+                    range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
+                    range = worksheet.get_Range("B16", "B16");
                     // Stored as a number, unlike the receipt branches, which write a captioned
                     // string.
-                    range2.Value2 = this._order;
-                    workbooks2 = application2.Workbooks;
-                    workbook2 = workbooks2.get_Item(1);
-                    workbook2.Save();
-                    application2.Quit();
+                    range.Value2 = this._order;
+                    workbooks = application.Workbooks;
+                    workbook = workbooks.get_Item(1);
+                    workbook.Save();
+                    application.Quit();
                 }
             }
             else
@@ -262,103 +255,82 @@ namespace RSSReader {
                 // template file and the suggested file name.
                 if (this._method == 2)
                 {
-                    SaveFileDialog dialog3 = new SaveFileDialog();
-                    dialog3.FileName = "Квитанция для оплаты 'Нормативные акты' на месяц";
-                    dialog3.DefaultExt = ".xls";
-                    dialog3.Filter = "Excel books 97-2003 (.xls)|*.xls";
-                    DialogResult result3 = dialog3.ShowDialog();
-                    if (result3 != DialogResult.OK)
+                    SaveFileDialog dialog = new SaveFileDialog();
+                    dialog.FileName = "Квитанция для оплаты 'Нормативные акты' на месяц";
+                    dialog.DefaultExt = ".xls";
+                    dialog.Filter = "Excel books 97-2003 (.xls)|*.xls";
+                    DialogResult result = dialog.ShowDialog();
+                    if (result != DialogResult.OK)
                     {
                         return;
                     }
-                    string str4 = System.Windows.Forms.Application.ExecutablePath;
-                    str4 = str4.Substring(0, str4.LastIndexOf(Path.DirectorySeparatorChar));
-                    string str5 = dialog3.FileName;
-                    File.Copy(str4 + @"\orders\" + "Квитанция-месяц.xls", str5, true);
-                    this.ExFile = str5;
-                    Microsoft.Office.Interop.Excel.Application application3 = new Microsoft.Office.Interop.Excel.ApplicationClass();
-                    application3.Visible = true;
-                    Workbooks workbooks3 = application3.Workbooks;
+                    string folder = System.Windows.Forms.Application.ExecutablePath;
+                    folder = folder.Substring(0, folder.LastIndexOf(Path.DirectorySeparatorChar));
+                    string destFileName = dialog.FileName;
+                    File.Copy(folder + @"\orders\" + "Квитанция-месяц.xls", destFileName, true);
+                    this.ExFile = destFileName;
+                    Microsoft.Office.Interop.Excel.Application application = new Microsoft.Office.Interop.Excel.ApplicationClass();
+                    application.Visible = true;
+                    Workbooks workbooks = application.Workbooks;
                     // Passes the same two password arguments as the yearly receipt branch.
-                    Workbook workbook3 = application3.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
-                    Sheets sheets3 = workbook3.Worksheets;
-                    Worksheet worksheet3 = (Worksheet) sheets3.get_Item(1);
-                    Microsoft.Office.Interop.Excel.Range range3 = worksheet3.get_Range("C23", "C23");
-                    range3.Value2 = Settings.Default.p4;
-                    range3 = worksheet3.get_Range("C9", "C9");
-                    range3.Value2 = Settings.Default.p4;
-                    range3 = worksheet3.get_Range("C13", "C13");
-                    Microsoft.Office.Interop.Excel.Range range9 = range3;
-                    string[] textArray2 = new string[5];
-                    textArray2[0] = DateTime.Now.Day.ToString();
-                    textArray2[1] = ".";
-                    textArray2[2] = DateTime.Now.Month.ToString();
-                    textArray2[3] = ".";
-                    textArray2[4] = DateTime.Now.Year.ToString();
-                    range9.Value2 = string.Concat(textArray2);
+                    Workbook workbook = application.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, "WORKBOOK_PASSWORD", "WORKBOOK_PASSWORD", Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
+                    Sheets sheets = workbook.Worksheets;
+                    Worksheet worksheet = (Worksheet) sheets.get_Item(1);
+                    Microsoft.Office.Interop.Excel.Range range = worksheet.get_Range("C23", "C23");
+                    range.Value2 = Settings.Default.p4;
+                    range = worksheet.get_Range("C9", "C9");
+                    range.Value2 = Settings.Default.p4;
+                    range = worksheet.get_Range("C13", "C13");
+                    range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
                     // C27 gets the same date format built a second time from DateTime.Now, so it
                     // matches C13 unless the day changes between the two reads.
-                    range3 = worksheet3.get_Range("C27", "C27");
-                    Microsoft.Office.Interop.Excel.Range range10 = range3;
-                    string[] textArray3 = new string[5];
-                    textArray3[0] = DateTime.Now.Day.ToString();
-                    textArray3[1] = ".";
-                    textArray3[2] = DateTime.Now.Month.ToString();
-                    textArray3[3] = ".";
-                    textArray3[4] = DateTime.Now.Year.ToString();
-                    range10.Value2 = string.Concat(textArray3);
-                    range3 = worksheet3.get_Range("B12", "B12");
-                    range3.Value2 = "Номер заказа: " + this._order;
-                    range3 = worksheet3.get_Range("B26", "B26");
-                    range3.Value2 = "Номер заказа: " + this._order;
-                    workbooks3 = application3.Workbooks;
-                    workbook3 = workbooks3.get_Item(1);
-                    workbook3.Save();
-                    application3.Quit();
+                    range = worksheet.get_Range("C27", "C27");
+                    range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
+                    range = worksheet.get_Range("B12", "B12");
+                    range.Value2 = "Номер заказа: " + this._order;
+                    range = worksheet.get_Range("B26", "B26");
+                    range.Value2 = "Номер заказа: " + this._order;
+                    workbooks = application.Workbooks;
+                    workbook = workbooks.get_Item(1);
+                    workbook.Save();
+                    application.Quit();
                 }
                 else
                 {
-                    SaveFileDialog dialog4 = new SaveFileDialog();
-                    dialog4.FileName = "Счет для оплаты 'Нормативные акты' " + "на месяц";
-                    dialog4.DefaultExt = ".xlsx";
-                    dialog4.Filter = "Excel books 97-2003 (.xls)|*.xls";
-                    DialogResult result4 = dialog4.ShowDialog();
-                    if (result4 != DialogResult.OK)
+                    SaveFileDialog dialog = new SaveFileDialog();
+                    dialog.FileName = "Счет для оплаты 'Нормативные акты' " + "на месяц";
+                    dialog.DefaultExt = ".xlsx";
+                    dialog.Filter = "Excel books 97-2003 (.xls)|*.xls";
+                    DialogResult result = dialog.ShowDialog();
+                    if (result != DialogResult.OK)
                     {
                         return;
                     }
-                    string str6 = System.Windows.Forms.Application.ExecutablePath;
-                    str6 = str6.Substring(0, str6.LastIndexOf(Path.DirectorySeparatorChar));
-                    string str7 = dialog4.FileName;
-                    File.Copy(str6 + @"\orders\" + "Счет-месяц.xls", str7, true);
-                    this.ExFile = str7;
-                    Microsoft.Office.Interop.Excel.Application application4 = new Microsoft.Office.Interop.Excel.ApplicationClass();
-                    application4.Visible = true;
-                    application4.UserControl = true;
-                    Workbooks workbooks4 = application4.Workbooks;
+                    string folder = System.Windows.Forms.Application.ExecutablePath;
+                    folder = folder.Substring(0, folder.LastIndexOf(Path.DirectorySeparatorChar));
+                    string destFileName = dialog.FileName;
+                    File.Copy(folder + @"\orders\" + "Счет-месяц.xls", destFileName, true);
+                    this.ExFile = destFileName;
+                    Microsoft.Office.Interop.Excel.Application application = new Microsoft.Office.Interop.Excel.ApplicationClass();
+                    application.Visible = true;
+                    application.UserControl = true;
+                    Workbooks workbooks = application.Workbooks;
                     // Unlike the other three branches, this Open call passes no password
                     // arguments.
-                    Workbook workbook4 = application4.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
-                    Sheets sheets4 = workbook4.Worksheets;
-                    Worksheet worksheet4 = (Worksheet) sheets4.get_Item(1);
-                    Microsoft.Office.Interop.Excel.Range range4 = worksheet4.get_Range("C18", "C18");
-                    range4.Value2 = Settings.Default.p7;
-                    range4 = worksheet4.get_Range("D16", "D16");
-                    Microsoft.Office.Interop.Excel.Range range11 = range4;
-                    string[] textArray4 = new string[5];
-                    textArray4[0] = DateTime.Now.Day.ToString();
-                    textArray4[1] = ".";
-                    textArray4[2] = DateTime.Now.Month.ToString();
-                    textArray4[3] = ".";
-                    textArray4[4] = DateTime.Now.Year.ToString();
-                    range11.Value2 = string.Concat(textArray4);
-                    range4 = worksheet4.get_Range("B16", "B16");
+                    Workbook workbook = application.Workbooks.Open(this.ExFile, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value, Missing.Value);
+                    Sheets sheets = workbook.Worksheets;
+                    Worksheet worksheet = (Worksheet) sheets.get_Item(1);
+                    Microsoft.Office.Interop.Excel.Range range = worksheet.get_Range("C18", "C18");
+                    range.Value2 = Settings.Default.p7;
+                    range = worksheet.get_Range("D16", "D16");
+                    range.Value2 = DateTime.Now.Day.ToString() + "." + DateTime.Now.Month.ToString() + "." + DateTime.Now.Year.ToString();
+                    range = worksheet.get_Range("B16", "B16");
                     // As in the yearly invoice, B16 receives the bare integer.
-                    range4.Value2 = this._order;
-                    workbooks4 = application4.Workbooks;
-                    workbook4 = workbooks4.get_Item(1);
-                    workbook4.Save();
-                    application4.Quit();
+                    range.Value2 = this._order;
+                    workbooks = application.Workbooks;
+                    workbook = workbooks.get_Item(1);
+                    workbook.Save();
+                    application.Quit();
                 }
             }
         }
