@@ -15,7 +15,6 @@ namespace RSSReader
         {
             Qiwi,
             Sberbank,
-            Sber = Sberbank,
             Check
         }
     }

@@ -86,11 +86,11 @@ namespace RSSReader
             {
                 if (!string.IsNullOrEmpty(this.txtSurname.Text))
                 {
-                    if (!string.IsNullOrEmpty(this.CompanyTextBox.Text) || ((this._method == Buy.PayMethod.Qiwi) || (this._method == Buy.PayMethod.Sber)))
+                    if (!string.IsNullOrEmpty(this.CompanyTextBox.Text) || ((this._method == Buy.PayMethod.Qiwi) || (this._method == Buy.PayMethod.Sberbank)))
                     {
                         if (Utils.IsEmail(this.txtEmail.Text) && Utils.IsTelephone(this.txtTelephone.Text))
                         {
-                            if ((Utils.IsINN(this.INNTextBox.Text) || (this._method == Buy.PayMethod.Qiwi)) || (this._method == Buy.PayMethod.Sber))
+                            if ((Utils.IsINN(this.INNTextBox.Text) || (this._method == Buy.PayMethod.Qiwi)) || (this._method == Buy.PayMethod.Sberbank))
                             {
                                 if (this.checkAgree.Checked)
                                 {
@@ -101,42 +101,42 @@ namespace RSSReader
                                     Settings.Default.p7 = this.CompanyTextBox.Text;
                                     Settings.Default.p8 = this.INNTextBox.Text;
                                     Settings.Default.Save();
-                                    if (this._method == Buy.PayMethod.Sber)
+                                    if (this._method == Buy.PayMethod.Sberbank)
                                     {
                                         if (this._period == Buy.LicensePeriod.Month)
                                         {
-                                            string str2 = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}", new object[] { QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1) });
-                                            HttpWebRequest request = (HttpWebRequest)WebRequest.Create(str2);
-                                            string str3 = request.GetResponse().ResponseUri.ToString();
-                                            string s = str3.Substring(str3.IndexOf("ORDER_ID") + 9, (str3.IndexOf("&ID") - str3.IndexOf("ORDER_ID")) - 9);
-                                            checkId = Convert.ToInt32(s);
+                                            string orderUrl = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1));
+                                            WebRequest request = WebRequest.Create(orderUrl);
+                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
+                                            checkId = Convert.ToInt32(orderId);
                                         }
                                         if (this._period == Buy.LicensePeriod.Year)
                                         {
-                                            string str5 = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}", new object[] { QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1) });
-                                            HttpWebRequest request2 = (HttpWebRequest)WebRequest.Create(str5);
-                                            string str6 = request2.GetResponse().ResponseUri.ToString();
-                                            string str7 = str6.Substring(str6.IndexOf("ORDER_ID") + 9, (str6.IndexOf("&ID") - str6.IndexOf("ORDER_ID")) - 9);
-                                            checkId = Convert.ToInt32(str7);
+                                            string orderUrl = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1));
+                                            WebRequest request = WebRequest.Create(orderUrl);
+                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
+                                            checkId = Convert.ToInt32(orderId);
                                         }
                                     }
                                     if (this._method == Buy.PayMethod.Check)
                                     {
                                         if (this._period == Buy.LicensePeriod.Month)
                                         {
-                                            string str8 = string.Format("http://www.shop.example/order_sber_yur.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", new object[] { QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text) });
-                                            HttpWebRequest request3 = (HttpWebRequest)WebRequest.Create(str8);
-                                            string str9 = request3.GetResponse().ResponseUri.ToString();
-                                            string str10 = str9.Substring(str9.IndexOf("ORDER_ID") + 9, (str9.IndexOf("&ID") - str9.IndexOf("ORDER_ID")) - 9);
-                                            checkId = Convert.ToInt32(str10);
+                                            string orderUrl = string.Format("http://www.shop.example/order_sber_yur.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text));
+                                            WebRequest request = WebRequest.Create(orderUrl);
+                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
+                                            checkId = Convert.ToInt32(orderId);
                                         }
                                         if (this._period == Buy.LicensePeriod.Year)
                                         {
-                                            string str11 = string.Format("http://www.shop.example/order_sber_yur.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", new object[] { QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text) });
-                                            HttpWebRequest request4 = (HttpWebRequest)WebRequest.Create(str11);
-                                            string str12 = request4.GetResponse().ResponseUri.ToString();
-                                            string str13 = str12.Substring(str12.IndexOf("ORDER_ID") + 9, (str12.IndexOf("&ID") - str12.IndexOf("ORDER_ID")) - 9);
-                                            checkId = Convert.ToInt32(str13);
+                                            string orderUrl = string.Format("http://www.shop.example/order_sber_yur.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text));
+                                            WebRequest request = WebRequest.Create(orderUrl);
+                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
+                                            checkId = Convert.ToInt32(orderId);
                                         }
                                     }
                                     this.ToStep3Click(checkId);
