@@ -175,10 +175,9 @@ namespace RSSReader
         {
             string dbPath = String.Format("{0}\\{1}", Directory.GetCurrentDirectory(), dbFileName);
 
-            FileInfo fi = new FileInfo(dbPath);
-            if (fi.Exists)
+            if (File.Exists(dbPath))
             {
-                _db = new SQLiteDatabase(String.Format("{0}\\{1}", Directory.GetCurrentDirectory(), dbFileName));
+                _db = new SQLiteDatabase(dbPath);
             }
             else
             {
@@ -1203,7 +1202,7 @@ namespace RSSReader
         {
             if (!_scroll)
             {
-                contentWB1.Document.Body.ScrollTop = (int)(((double)_actHeight / 100) * (double)e.NewValue);
+                contentWB1.Document.Body.ScrollTop = (int)(((double)_actHeight / 100) * e.NewValue);
             }
             _scroll = false;
         }
@@ -1317,11 +1316,11 @@ namespace RSSReader
             {
                 if (contentWB1.Document.Body.ScrollTop <= contentWB1.Height)
                 {
-                    scrollBar.Value = (int)(((double)contentWB1.Document.Body.ScrollTop / (double)_actHeight) * 100);
+                    scrollBar.Value = (int)(((double)contentWB1.Document.Body.ScrollTop / _actHeight) * 100);
                 }
                 else
                 {
-                    scrollBar.Value = (int)(((double)(contentWB1.Document.Body.ScrollTop + contentWB1.Height) / (double)_actHeight) * 100);
+                    scrollBar.Value = (int)(((double)(contentWB1.Document.Body.ScrollTop + contentWB1.Height) / _actHeight) * 100);
                 }
             }
             _scroll = true;
