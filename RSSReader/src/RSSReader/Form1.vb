@@ -2,53 +2,53 @@ Imports System.Xml.XPath
 Namespace rssReader
 Public Class Form1
     Dim txtContent As String
-    Dim u As String
-    Dim c As String
+    Dim itemLink As String
+    Dim commentUrl As String
     '获取评论链接，返回URL
-    Private Function Get_Comments(ByVal u As String) As String
+    Private Function Get_Comments(ByVal pageUrl As String) As String
         Try
-            Dim WebClient As New System.Net.WebClient()
-            Dim wc() As Byte = WebClient.DownloadData(u)
+            Dim client As New System.Net.WebClient()
+            Dim pageBytes() As Byte = client.DownloadData(pageUrl)
             ' Encoding.Default is the system ANSI code page, so the page is decoded with the local
             ' machine's encoding.
-            Dim s As String = System.Text.Encoding.Default.GetString(wc)
+            Dim page As String = System.Text.Encoding.Default.GetString(pageBytes)
 
             '获取RSS的thePostID
-            Dim m1 = s.IndexOf("+thepostid;")
-            If m1 = -1 Then
-                m1 = s.IndexOf("+thepostid ;")
+            Dim postIdAt = page.IndexOf("+thepostid;")
+            If postIdAt = -1 Then
+                postIdAt = page.IndexOf("+thepostid ;")
             End If
 
-            Dim s2 As String = s.Substring(m1, s.Length - m1)
-            Dim m2 = s2.IndexOf("</script>")
+            Dim fromPostId As String = page.Substring(postIdAt, page.Length - postIdAt)
+            Dim scriptEnd = fromPostId.IndexOf("</script>")
 
             '获取theboard值
-            Dim s3 As String = s2.Substring(0, m2)
+            Dim script As String = fromPostId.Substring(0, scriptEnd)
 
-            Dim m5 = s3.IndexOf("""talk1"").href =")
-            Dim m4 = s3.IndexOf("+theboard+")
+            Dim hrefAt = script.IndexOf("""talk1"").href =")
+            Dim boardAt = script.IndexOf("+theboard+")
             ' The href must come before "+theboard+" in the script. Otherwise the length is
             ' negative, Substring throws, and the result is "".
-            Dim s4 As String = s3.Substring(m5, m4 - m5)
+            Dim hrefPart As String = script.Substring(hrefAt, boardAt - hrefAt)
 
             '拼装get_comment_number function
-            Dim str As String
-            str = s4.Replace("talk1"").href =", "")
-            Dim tmp As String = str.Replace("""", "")
+            Dim hrefValue As String
+            hrefValue = hrefPart.Replace("talk1"").href =", "")
+            Dim prefix As String = hrefValue.Replace("""", "")
 
-            Dim m_start = s3.IndexOf("reply_setHidden(")
+            Dim replyStart = script.IndexOf("reply_setHidden(")
             ' LastIndexOf drops the closing parenthesis. For example, reply_setHidden('bbs','123')
             ' leaves "bbs,123".
-            Dim m_end = s3.LastIndexOf(")")
+            Dim replyEnd = script.LastIndexOf(")")
 
-            Dim s5 As String = s3.Substring(m_start, m_end - m_start)
-            Dim y As String = s5.Replace("reply_setHidden(", "").Replace("'", "")
+            Dim replyCall As String = script.Substring(replyStart, replyEnd - replyStart)
+            Dim replyArgs As String = replyCall.Replace("reply_setHidden(", "").Replace("'", "")
 
-            Dim str2 = y.Split(",")
+            Dim args = replyArgs.Split(",")
 
             ' This joins the href prefix, the first argument, "/", the second argument and
-            ' ".html". With the example above, that is tmp & "bbs/123.html".
-            Dim result As String = tmp + str2(0) & "/" + str2(1) & ".html".Trim
+            ' ".html". With the example above, that is prefix & "bbs/123.html".
+            Dim result As String = prefix + args(0) & "/" + args(1) & ".html".Trim
             Return result
         Catch ex As Exception
             MsgBox("获取评论地址失败")
@@ -142,7 +142,7 @@ Public Class Form1
         '获取描述内容
         RichTextBox1.Text = If(DataGridView1.Columns.Contains("description"), Convert.ToString(DataGridView1.Rows(row).Cells("description").Value), "")
         '获取URL
-        u = If(DataGridView1.Columns.Contains("link"), Convert.ToString(DataGridView1.Rows(row).Cells("link").Value), "")
+        itemLink = If(DataGridView1.Columns.Contains("link"), Convert.ToString(DataGridView1.Rows(row).Cells("link").Value), "")
     End Sub
 
     Private Function IsWebUrl(ByVal s As String) As Boolean
@@ -154,22 +154,22 @@ Public Class Form1
     End Function
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        ' In VB, Nothing equals "", so an unset u also fails this check.
-        If u <> "" AndAlso IsWebUrl(u) Then
-            System.Diagnostics.Process.Start(u)
+        ' In VB, Nothing equals "", so an unset itemLink also fails this check.
+        If itemLink <> "" AndAlso IsWebUrl(itemLink) Then
+            System.Diagnostics.Process.Start(itemLink)
         Else
             MsgBox("没有正常获取URL")
         End If
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        If u <> "" Then
-            c = Get_Comments(u)
-            If c = "" Then
+        If itemLink <> "" Then
+            commentUrl = Get_Comments(itemLink)
+            If commentUrl = "" Then
                 MsgBox("没有正常获取评论URL")
             Else
                 '去掉空格和传回评论URL
-                Dim target As String = c.Trim().Replace(" ", "")
+                Dim target As String = commentUrl.Trim().Replace(" ", "")
                 If IsWebUrl(target) Then
                     System.Diagnostics.Process.Start(target)
                 Else
