@@ -57,11 +57,11 @@ Public Class addRss
         myConnectWriteToAccess.Open()
         Dim myCommandFavorite As OleDbCommand
         Dim strSQLInsertToFavoriteTitle As String
-        Dim WebUrl As String = txtUrl.Text.ToString()
-        Dim WebName As String = txtWn.Text.ToString()
+        Dim WebUrl As String = txtUrl.Text
+        Dim WebName As String = txtWn.Text
         ' Stores the displayed text of both combo boxes joined by a hyphen, not their IDs, so
         ' categories "A" and "B" are saved as "A-B".
-        Dim WebTypeId As String = typeId1.Text.ToString() + "-" + typeId2.Text.ToString()
+        Dim WebTypeId As String = typeId1.Text + "-" + typeId2.Text
         ' The round trip through a string drops fractional seconds.
         Dim AddDate As Date = CDate(DateTime.Now.ToString())
         strSQLInsertToFavoriteTitle = "INSERT INTO rssData(URL,WebName,AddDate,TypeId) " & _
