@@ -31,10 +31,10 @@ namespace RSSReader
         /// <summary>
         /// show a notification about new items in a feed
         /// </summary>
-        public void RSSReader_NewItem(string feedname, int newquanity)
+        public void RSSReader_NewItem(string feedname, int newquantity)
         {
             Logger.Instance.Log("FormView", "new items!");
-            NotificationIcon.BalloonTipText = string.Format("You have got {0} new items in {1}.",newquanity,feedname);
+            NotificationIcon.BalloonTipText = string.Format("You have got {0} new items in {1}.",newquantity,feedname);
             NotificationIcon.ShowBalloonTip(500);
         }
 
@@ -44,7 +44,7 @@ namespace RSSReader
         private void RefreshTreeView(bool fromFile)
         {
             // bold font for every unread child node
-            System.Drawing.Font okfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Bold);
+            System.Drawing.Font unreadfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Bold);
             System.Drawing.Font readfont = new System.Drawing.Font(Items.Font, System.Drawing.FontStyle.Regular);
             Logger.Instance.Log("FormView", "clearing the list.");
             Items.Nodes.Clear();
@@ -74,7 +74,7 @@ namespace RSSReader
                         // if the item is not read, bolden the font
                         if (!tempRSSObject.items[tc].isRead)
                         {
-                            tempTreenodeArray[tc].NodeFont = okfont;
+                            tempTreenodeArray[tc].NodeFont = unreadfont;
                         }
                         else
                         {
@@ -86,7 +86,7 @@ namespace RSSReader
                     if (tempRSSObject.unreadItems > 0)
                     {
                         // if item contains unread children, make it bold!
-                        tempParentNode.NodeFont = okfont;
+                        tempParentNode.NodeFont = unreadfont;
                         Logger.Instance.Log("FormView", string.Format("{0} unread items: {1}",tempRSSObject.title, tempRSSObject.unreadItems));
                         tempParentNode.Text = string.Format("{0} ({1})", tempRSSObject.title, tempRSSObject.unreadItems);
                     }

@@ -48,15 +48,15 @@ namespace RSSReader.GUI
         }
 
 
-        public void RSSReader_NewItem(string feedname, int newquanity)
+        public void RSSReader_NewItem(string feedname, int newquantity)
         {
             if (this.InvokeRequired)
             {
-                this.BeginInvoke(new Reader.NewItemHandler(RSSReader_NewItem), feedname, newquanity);
+                this.BeginInvoke(new Reader.NewItemHandler(RSSReader_NewItem), feedname, newquantity);
                 return;
             }
             Logger.Instance.Log("FormView", "new items!");
-            this.NotificationIcon.BalloonTipText = String.Format("You have got {0} new items in {1}.", newquanity, feedname);
+            this.NotificationIcon.BalloonTipText = String.Format("You have got {0} new items in {1}.", newquantity, feedname);
             this.NotificationIcon.ShowBalloonTip(500);
         }
 
@@ -76,34 +76,34 @@ namespace RSSReader.GUI
 
             if (this.RSSFeed.Count > 0)
             {
-                Font UnreadItems = new Font(this.Items.Font, FontStyle.Bold);
-                Font ReadItems = new Font(this.Items.Font, FontStyle.Regular);
+                Font unreadFont = new Font(this.Items.Font, FontStyle.Bold);
+                Font readFont = new Font(this.Items.Font, FontStyle.Regular);
                 Logger.Instance.Log("FormView", "creating new treenode for each rss feed...");
                 foreach (RSSObject feed in this.RSSFeed)
                 {
-                    TreeNode[] node = new TreeNode[feed.items.Count];
+                    TreeNode[] itemNodes = new TreeNode[feed.items.Count];
                     for (int i = 0; i < feed.items.Count; i++)
                     {
-                        node[i] = new TreeNode(feed.items[i].title + String.Format(" [{0}]", Reader.getDateTime(feed.items[i].pubDate)));
+                        itemNodes[i] = new TreeNode(feed.items[i].title + String.Format(" [{0}]", Reader.getDateTime(feed.items[i].pubDate)));
                         if (!feed.items[i].isRead)
-                            node[i].NodeFont = UnreadItems;
+                            itemNodes[i].NodeFont = unreadFont;
                         else
-                            node[i].NodeFont = ReadItems;
+                            itemNodes[i].NodeFont = readFont;
                     }
 
-                    TreeNode item = new TreeNode("", node);
+                    TreeNode feedNode = new TreeNode("", itemNodes);
                     if (feed.unreadItems > 0)
                     {
-                        item.NodeFont = UnreadItems;
+                        feedNode.NodeFont = unreadFont;
                         Logger.Instance.Log("FormView", String.Format("{0} unread items: {1}", feed.title, feed.unreadItems));
-                        item.Text = String.Format("{0} ({1})", feed.title, feed.unreadItems);
+                        feedNode.Text = String.Format("{0} ({1})", feed.title, feed.unreadItems);
                     }
                     else
                     {
-                        item.NodeFont = ReadItems;
-                        item.Text = feed.title;
+                        feedNode.NodeFont = readFont;
+                        feedNode.Text = feed.title;
                     }
-                    this.Items.Nodes.Add(item);
+                    this.Items.Nodes.Add(feedNode);
                 }
                 Logger.Instance.Log("FormView", "created.");
                 Logger.Instance.Log("FormView", "setting right side content to first feeds first item.");

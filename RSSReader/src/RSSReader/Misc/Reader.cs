@@ -15,7 +15,7 @@ namespace RSSReader.Misc
     /// </summary>
     public static class Reader
     {
-        public delegate void NewItemHandler(string feedname, int newquanity);
+        public delegate void NewItemHandler(string feedname, int newquantity);
 
         /// <summary>
         /// Raised when a download brings items that the feed's file did not hold.
