@@ -1,6 +1,6 @@
 Imports rssReader
 
-' Each job of the program through its own forms and table adapter, on a fresh database.
+' What the program does, through its own forms and table adapter, on a fresh database.
 Public Class AppTests
     Private Const Feed As String = "<?xml version=""1.0"" encoding=""utf-8""?><rss version=""2.0""><channel><title>Site</title>" &
         "<item><title>First</title><link>{base}p1.html</link><id>1</id><description>First description</description></item>" &

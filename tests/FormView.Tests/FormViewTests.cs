@@ -14,7 +14,7 @@ using Xunit;
 namespace FormView.Tests
 {
     /// <summary>
-    /// The window's jobs, run on the window itself (under a display: xvfb-run).
+    /// What the window does, run on the window itself (under a display: xvfb-run).
     /// </summary>
     public class FormViewTests
     {

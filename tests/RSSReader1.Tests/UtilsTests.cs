@@ -8,7 +8,7 @@ using Xunit;
 namespace RSSReader1.Tests
 {
     /// <summary>
-    /// The rules of Utils that the reader's jobs rest on.
+    /// The rules of Utils that the reader rests on.
     /// </summary>
     public class UtilsTests
     {
