@@ -15,7 +15,7 @@ namespace RSSReader
             GovernmentRegulations = 2,
             MinistriesOrders = 3,
             MinistriesLetters = 4,
-            JudicalDecisions = 5,
+            JudicialDecisions = 5,
             InfoLetters = 6,
             RedactionMessages = 7,
         }

@@ -456,7 +456,7 @@ namespace RSSReader
                     dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.MinistriesLetters);
                     break;
                 case NewsType.DocJud:
-                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicalDecisions);
+                    dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicialDecisions);
                     break;
                 case NewsType.DocInfo:
                     dxGridNews.DataSource = DB.GetNewsForGroup(_db, (int)RSSData.DocumentGroup.InfoLetters);
@@ -950,7 +950,7 @@ namespace RSSReader
                 treeNews.Nodes[0].Nodes["DocLetters"].Text = "Письма министерств";
             }
 
-            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicalDecisions);
+            groupCount = DB.CountUnreadNewsForGroup(_db, (int)RSSData.DocumentGroup.JudicialDecisions);
             if (groupCount > 0)
             {
                 treeNews.Nodes[0].Nodes["DocJud"].NodeFont = new Font(treeNews.Font, FontStyle.Bold);

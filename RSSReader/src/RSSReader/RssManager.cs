@@ -282,7 +282,7 @@ namespace RSSReader
                 case (int)RSSData.DocumentGroup.MinistriesLetters:
                     name = "Письмо ";
                     break;
-                case (int)RSSData.DocumentGroup.JudicalDecisions:
+                case (int)RSSData.DocumentGroup.JudicialDecisions:
                     name = "Судебное решение ";
                     break;
                 case (int)RSSData.DocumentGroup.InfoLetters:
