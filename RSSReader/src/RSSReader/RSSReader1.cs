@@ -109,15 +109,13 @@ namespace RSSReader
                         }
                     }
 
-                    Rectangle r = new Rectangle(e.Bounds.Left, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height);
-
                     if ((bool)dxGridViewNews.GetRowCellValue(e.RowHandle, "IsFavourite"))
                     {
-                        e.Graphics.DrawImageUnscaled(imgListStars.Images[0], r);
+                        e.Graphics.DrawImageUnscaled(imgListStars.Images[0], e.Bounds);
                     }
                     else
                     {
-                        e.Graphics.DrawImageUnscaled(imgListStars.Images[1], r);
+                        e.Graphics.DrawImageUnscaled(imgListStars.Images[1], e.Bounds);
                     }
                 }
             };
