@@ -448,8 +448,7 @@ namespace RSSReader.GUI
                 try
                 {
                     Logger.Instance.Log("FormView", "adding new item to feeds.");
-                    int newIndex = App.Config.Count;
-                    this.RSSFeed.Add(Reader.getFeed(App.Config[newIndex-1]));
+                    this.RSSFeed.Add(Reader.getFeed(App.Config[App.Config.Count - 1]));
                     Logger.Instance.Log("FormView", String.Format("currently there are {0} feeds in library.", this.RSSFeed.Count));
                     Logger.Instance.Log("FormView", "refreshing list...");
                     this.RefreshTreeView(false);
