@@ -291,7 +291,7 @@ namespace RSSReader
             int i = Items.SelectedNode.Index;
             // load xml file
             var xdoc = System.Xml.Linq.XDocument.Load(RSSFeed[i].filename);
-            var elements = (from el in xdoc.Root.Element("channel").Elements("item") select el).ToList();
+            var elements = xdoc.Root.Element("channel").Elements("item").ToList();
             // mark every item as read
             foreach (System.Xml.Linq.XElement el in elements)
             {
