@@ -38,7 +38,6 @@ namespace RSSReader
             NotificationIcon.ShowBalloonTip(500);
         }
 
-        private delegate void RefreshTree(bool fromFile);
         // feed HTML is shown under a policy that lets it run no script and load no plugin or frame
         private const string NoScript = "<meta http-equiv=\"Content-Security-Policy\" content=\"script-src 'none'; object-src 'none'; frame-src 'none'\">";
         private void RefreshTreeView(bool fromFile)

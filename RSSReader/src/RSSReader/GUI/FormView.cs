@@ -18,8 +18,6 @@ namespace RSSReader.GUI
 
         public List<RSSObject> RSSFeed { get; set; }
 
-        private delegate void RefreshTree(bool fromFile);
-
         // feed HTML is shown under a policy that lets it run no script and load no plugin or frame
         private const string NoScript = "<meta http-equiv=\"Content-Security-Policy\" content=\"script-src 'none'; object-src 'none'; frame-src 'none'\">";
 
