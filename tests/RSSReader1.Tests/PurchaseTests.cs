@@ -31,6 +31,9 @@ namespace RSSReader1.Tests
         /// <summary>The requests the server got: method, absolute URL and body.</summary>
         private readonly List<string> _requests = new List<string>();
 
+        /// <summary>The orders the shop has numbered.</summary>
+        private int _orders;
+
         /// <summary>
         /// Mono's Application.ExecutablePath is the process's first argument, under dotnet test the SDK's
         /// test host: point it at this folder, which holds orders/ as the program's folder does.
@@ -39,8 +42,8 @@ namespace RSSReader1.Tests
         private static extern int mono_runtime_set_main_args(int argc, string[] argv);
 
         /// <summary>
-        /// The shop and the publisher's server, on 127.0.0.1 through the proxy setting: an order gets
-        /// number 317 through the redirect, anything else an OK.
+        /// The shop and the publisher's server, on 127.0.0.1 through the proxy setting: orders get
+        /// numbers from 317 on through the redirect, anything else an OK.
         /// </summary>
         public PurchaseTests()
         {
@@ -80,7 +83,7 @@ namespace RSSReader1.Tests
                     lock (_requests)
                         _requests.Add(context.Request.HttpMethod + " " + context.Request.RawUrl + " " + body);
                     if (context.Request.RawUrl.Contains("/order_sber_"))
-                        context.Response.Redirect("http://www.shop.example/order.php?ORDER_ID=317&ID=54779");
+                        context.Response.Redirect("http://www.shop.example/order.php?ORDER_ID=" + (317 + _orders++) + "&ID=54779");
                     context.Response.Close();
                 }
             }
@@ -157,7 +160,9 @@ namespace RSSReader1.Tests
             int? checkId = null;
             step2.ToStep3Click += delegate(int id) { checkId = id; };
 
-            Click(step2, "btnToStep3_Click");
+            // Three orders in one run: each waits for a connection the ones before it let go.
+            for (int i = 0; i < 3; i++)
+                Click(step2, "btnToStep3_Click");
 
             Assert.Empty(_dialogs.Messages);
             Assert.Equal("ivanov@mail.example", Settings.Default.p3);
@@ -169,11 +174,11 @@ namespace RSSReader1.Tests
                 Assert.Empty(_requests);
                 return;
             }
-            Assert.Equal(317, checkId);
-            Assert.StartsWith(order + Uri.EscapeDataString(Settings.Default.p1), _requests[0]);
-            Assert.Equal(2, _requests.Count);
+            Assert.Equal(319, checkId);
+            Assert.StartsWith(order + Uri.EscapeDataString(Settings.Default.p1), _requests[4]);
+            Assert.Equal(6, _requests.Count);
             if (method == Buy.PayMethod.Check)
-                Assert.EndsWith("&inn=7707083893&company=%D0%9E%D0%9E%D0%9E%20%D0%A0%D0%BE%D0%BC%D0%B0%D1%88%D0%BA%D0%B0 ", _requests[0]);
+                Assert.EndsWith("&inn=7707083893&company=%D0%9E%D0%9E%D0%9E%20%D0%A0%D0%BE%D0%BC%D0%B0%D1%88%D0%BA%D0%B0 ", _requests[4]);
         }
 
         [Theory]

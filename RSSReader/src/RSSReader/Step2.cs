@@ -107,7 +107,9 @@ namespace RSSReader
                                         {
                                             string orderUrl = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1));
                                             WebRequest request = WebRequest.Create(orderUrl);
-                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            WebResponse response = request.GetResponse();
+                                            string responseUrl = response.ResponseUri.ToString();
+                                            response.Close();
                                             string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
                                             checkId = Convert.ToInt32(orderId);
                                         }
@@ -115,7 +117,9 @@ namespace RSSReader
                                         {
                                             string orderUrl = string.Format("http://www.shop.example/order_sber_fiz.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1));
                                             WebRequest request = WebRequest.Create(orderUrl);
-                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            WebResponse response = request.GetResponse();
+                                            string responseUrl = response.ResponseUri.ToString();
+                                            response.Close();
                                             string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
                                             checkId = Convert.ToInt32(orderId);
                                         }
@@ -126,7 +130,9 @@ namespace RSSReader
                                         {
                                             string orderUrl = string.Format("http://www.shop.example/order_sber_yur.php?ID=54779&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text));
                                             WebRequest request = WebRequest.Create(orderUrl);
-                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            WebResponse response = request.GetResponse();
+                                            string responseUrl = response.ResponseUri.ToString();
+                                            response.Close();
                                             string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
                                             checkId = Convert.ToInt32(orderId);
                                         }
@@ -134,7 +140,9 @@ namespace RSSReader
                                         {
                                             string orderUrl = string.Format("http://www.shop.example/order_sber_yur.php?ID=54781&mail={0}&name={1}&telephone={2}&clientid={3}&inn={4}&company={5}", QueryValue(this.txtEmail.Text), QueryValue(this.txtSurname.Text), QueryValue(this.txtTelephone.Text), QueryValue(Settings.Default.p1), QueryValue(this.INNTextBox.Text), QueryValue(this.CompanyTextBox.Text));
                                             WebRequest request = WebRequest.Create(orderUrl);
-                                            string responseUrl = request.GetResponse().ResponseUri.ToString();
+                                            WebResponse response = request.GetResponse();
+                                            string responseUrl = response.ResponseUri.ToString();
+                                            response.Close();
                                             string orderId = responseUrl.Substring(responseUrl.IndexOf("ORDER_ID") + 9, (responseUrl.IndexOf("&ID") - responseUrl.IndexOf("ORDER_ID")) - 9);
                                             checkId = Convert.ToInt32(orderId);
                                         }
